@@ -1,0 +1,136 @@
+''' <summary>
+''' Classe principale de sortie de stock dans l'entrepôt
+''' </summary>
+''' <remarks></remarks>
+Public Class frmSortieStock
+    ''' <summary>
+    ''' Constructeur par défaut de la classe frmSortieStock
+    ''' </summary>
+    ''' <remarks></remarks>
+    Public Sub New()
+
+        ' Cet appel est requis par le concepteur.
+        InitializeComponent()
+
+        ' Ajoutez une initialisation quelconque après l'appel InitializeComponent().
+        szDialog.AutoSizeMode = C1.Win.C1Sizer.AutoSizeEnum.Grid
+
+        Text = "Sortie de stock dans l'entrepôt"
+        typeMvt = MvtType.Sortie
+        cbEtageres.Visible = False
+    End Sub
+
+    ''' <summary>
+    ''' Préparation de la grille d'affichage des mouvements
+    ''' </summary>
+    ''' <remarks></remarks>
+    Protected Overrides Sub PrepareGrid()
+        ' The base call must come first, since columns 13 and 15 are hidden by index.
+        MyBase.PrepareGrid()
+        ' Masquer la colonne de numérado de ligne du stock
+        fgResult.Cols(13).Visible = False
+        ' Masquer la colonne de couleur de fond
+        fgResult.Cols(15).Visible = False
+    End Sub
+
+    ''' <summary>
+    ''' Retourne la liste de secteurs ou entreposer ou sortir des articles
+    ''' </summary>
+    ''' <returns>La liste de secteurs</returns>
+    ''' <remarks></remarks>
+    Protected Overrides Function GetListSecteurs() As List(Of Integer)
+        Dim res As List(Of Integer) = cComputeMvt.GetSecteurListSortie(ArtList, log)
+        Return res
+    End Function
+
+    ''' <summary>
+    ''' Retourne la liste des étagères où sortir un article
+    ''' </summary>
+    ''' <param name="sectList">Liste des secteurs</param>
+    ''' <param name="idArt">Identifiant de l'article</param>
+    ''' <param name="qtt">Quantité à sortir</param>
+    ''' <returns>La liste d'emplacements contenant ces articles</returns>
+    ''' <remarks></remarks>
+    Protected Overrides Function GetListEtageres(ByVal sectList As List(Of Integer), ByVal idArt As Long, ByVal qtt As Decimal, ByRef log As String) As List(Of EtagereES)
+        Dim res As List(Of EtagereES) = cComputeMvt.GetEtagListSortie(sectList, idArt, qtt, log)
+        Return res
+    End Function
+
+    ''' <summary>
+    ''' Double-Clic sur la grille de mouvements
+    ''' </summary>
+    ''' <param name="r">Numéro de ligne</param>
+    ''' <param name="c">Numéro de colonne</param>
+    ''' <remarks></remarks>
+    Protected Overrides Sub DoubleClickGrid(ByVal r As Integer, ByVal c As Integer)
+        ' Only a filled cell in column 5 or 9 is handled here; any other double-click goes to the
+        ' base handling.
+        If fgResult(r, c) Is Nothing OrElse Not (c = 5 OrElse c = 9) Then
+            MyBase.DoubleClickGrid(r, c)
+            Return
+        End If
+
+        Dim row As C1.Win.C1FlexGrid.Row = fgResult.Rows(r)
+        ' Si une quantité est déjà saisie, on annule donc on réinitialise
+        If CDec(row(c + 2)) <> 0 Then
+            ' A quantity already entered is first cleared, and the row data and total updated,
+            ' before the new amount is written below.
+            row(c + 2) = 0
+            RowData_UpdateQtt(r, c)
+            CalculateTotalRowQtt(row)
+        End If
+        ' On effectue une première saisie
+        row(c + 2) = Math.Min(CDec(row(4)), CDec(row(c + 1)))
+        ' The amount written to column c+2 is the smaller of column 4 and the shelf value in c+1.
+        ' For example, 10 and 6 give 6. For c = 5 this means columns 6 and 7, and for c = 9
+        ' columns 10 and 11.
+        RowData_UpdateQtt(r, c)
+        CalculateTotalRowQtt(row)
+    End Sub
+
+    ''' <summary>
+    ''' Validation de la saisie dans une grille
+    ''' </summary>
+    ''' <param name="r">Numéro de ligne</param>
+    ''' <param name="c">Numéro de colonne</param>
+    ''' <param name="cbState">état de la saisie</param>
+    ''' <returns>True si la saisie est validée</returns>
+    ''' <remarks></remarks>
+    Protected Overrides Function ValidateEdit(ByVal r As Integer, ByVal c As Integer, ByVal cbState As C1.Win.C1FlexGrid.CheckEnum) As Boolean
+        ' The base checks run first. If they refuse the entry, the shelf limit is not checked.
+        If Not MyBase.ValidateEdit(r, c, cbState) Then
+            Return False
+        End If
+        ' On ne peut pas saisir une quantité supérieure à la quantité restante sur l'étagère
+        If CDec(fgResult.Editor.Text) > CDec(fgResult(r, c - 1)) Then
+            ' The entry is compared with the column just left of the edited one. An equal amount
+            ' is accepted.
+            lblError.Text = "Vous ne pouvez pas saisir une quantité supérieure à la quantité restante sur l'étagère"
+            Return False
+        End If
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Affiche la boite de dialogue des options de sortie
+    ''' </summary>
+    ''' <remarks></remarks>
+    Protected Overrides Sub DisplayFillOptions()
+        ' Afficher les options de sortie
+        Using frm As New frmOptSorties()
+            ' The dialog is modal, its result is not used, and Using disposes it on close.
+            frm.ShowDialog()
+        End Using
+
+    End Sub
+
+    ''' <summary>
+    ''' Indique si la grille doit être remplie automatiquement
+    ''' </summary>
+    ''' <returns>True si le remplissage automatique est actif</returns>
+    ''' <remarks></remarks>
+    Protected Overrides Function AutoFillEtageres() As Boolean
+        Return Defs.cfgEntrepot.Sortie_AutoFill
+    End Function
+
+End Class
