@@ -140,4 +140,40 @@ Public Class cComputeMvt
 
     End Function
 
+    Public Shared Function GetEtagListSortie(ByVal sectList As List(Of Integer), ByVal idArticle As Long, ByVal qttASortir As Decimal, ByRef log As String) As List(Of EtagereES)
+
+        Dim le As List(Of EtagereES)
+
+        Using m_dcEntrepot As New dcEntrepotDataContext(gDBConfigMgr.cxString)
+            'étagères du dépôt contenant l'article
+            Dim req = From rg In m_dcEntrepot.RangementEntrepots Where rg.idArt = idArticle And rg.qtt > 0 And rg.EtagereEntrepot.RangeeEntrepot.AlleeEntrepot.SecteurEntrepot.IdDepot = gIdDepot
+            If sectList IsNot Nothing Then req = req.Where(Function(rg) sectList.Contains(rg.EtagereEntrepot.RangeeEntrepot.AlleeEntrepot.IdSecteur))
+            If cfgEntrepot.Sortie_OnlyPicking Then req = req.Where(Function(rg) rg.EtagereEntrepot.Picking = True)
+
+            ' Les moins pleines d'abord, sinon les plus pleines d'abord (moins de mouvements)
+            If cfgEntrepot.Sortie_PrioriteMoinsPleine Then
+                req = req.OrderBy(Function(rg) rg.qtt)
+            Else
+                req = req.OrderByDescending(Function(rg) rg.qtt)
+            End If
+
+            le = (From rg In req Select New EtagereES(rg.EtagereEntrepot.Id, rg.EtagereEntrepot.Code, rg.EtagereEntrepot.Picking, rg.qtt)).ToList
+        End Using
+
+        'répartition de la quantité dans l'ordre des étagères, dans la limite de leur stock
+        Dim reste As Decimal = qttASortir
+        For Each etag In le
+            If reste = 0 Then Exit For
+            etag.qttBon = Math.Min(reste, etag.qttSto)
+            reste -= etag.qttBon
+        Next
+
+        If reste > 0 Then
+            log &= String.Format("Le stock de l'article {0} sur les étagères ({1}) n'est pas suffisant pour réaliser le mouvement ({2}), il manque {3}" & vbCrLf, idArticle, qttASortir - reste, qttASortir, reste)
+        End If
+
+        Return le
+
+    End Function
+
 End Class

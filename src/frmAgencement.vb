@@ -100,6 +100,56 @@ Public Class frmAgencement
         fgResult.AllowMerging = AllowMergingEnum.Free
     End Sub
 
+    ''' <summary>
+    ''' Remplit la grille avec les allées du secteur courant, leurs rangées et leurs étagères.
+    ''' </summary>
+    Protected Overrides Function FillGrid() As Integer
+        Dim nbLignes As Integer = 0
+        Using dc As New dcEntrepotDataContext(gDBConfigMgr.cxString)
+            Dim allees As List(Of AlleeEntrepot) = (From a In dc.AlleeEntrepots Where a.IdSecteur = _currentSecteur Order By a.Code).ToList
+            Dim rangees As List(Of RangeeEntrepot) = (From r In dc.RangeeEntrepots Where r.AlleeEntrepot.IdSecteur = _currentSecteur Order By r.Code).ToList
+            Dim etageres As List(Of EtagereEntrepot) = (From e In dc.EtagereEntrepots Where e.RangeeEntrepot.AlleeEntrepot.IdSecteur = _currentSecteur Order By e.Code).ToList
+
+            For Each a In allees
+                ' Ligne allée : pas d'id rangée
+                Dim rowA As Row = fgResult.Rows.Add()
+                rowA(ColDef.Allee) = a.Code
+                rowA(ColDef.Tmp) = a.Code
+                rowA(ColDef.IdAllee) = a.Id
+                StyleLigne(rowA.Index, styleAllee)
+                nbLignes += 1
+                For Each r In rangees.Where(Function(x) x.IdAllee = a.Id)
+                    ' Ligne rangée : pas d'id étagère
+                    Dim rowR As Row = fgResult.Rows.Add()
+                    rowR(ColDef.Rangee) = r.Code
+                    rowR(ColDef.Tmp) = r.Code
+                    rowR(ColDef.IdAllee) = a.Id
+                    rowR(ColDef.IdRangee) = r.Id
+                    StyleLigne(rowR.Index, styleRangee)
+                    nbLignes += 1
+                    For Each e In etageres.Where(Function(x) x.IdRangee = r.Id)
+                        Dim rowE As Row = fgResult.Rows.Add()
+                        rowE(ColDef.Hauteur) = cEntrepotTools.CodeHauteur(a.Code, r.Code, e.Code)
+                        rowE(ColDef.Code) = e.Code
+                        rowE(ColDef.EAN) = e.EAN
+                        rowE(ColDef.Picking) = e.Picking
+                        rowE(ColDef.IdEtagere) = e.Id
+                        rowE(ColDef.IdAllee) = a.Id
+                        rowE(ColDef.IdRangee) = r.Id
+                        nbLignes += 1
+                    Next
+                Next
+            Next
+        End Using
+        Return nbLignes
+    End Function
+
+    Private Sub StyleLigne(ByVal r As Integer, ByVal style As C1.Win.C1FlexGrid.CellStyle)
+        For c As Integer = 0 To ColDef.LastCol - 1
+            fgResult.SetCellStyle(r, c, style)
+        Next
+    End Sub
+
     Dim _currentRow As Integer = 0
     Protected Overrides Function PreProcessSearch() As Boolean
         ' Sauvegarder la ligne de grid courante

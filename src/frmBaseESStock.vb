@@ -4,7 +4,7 @@ Imports Syvoza.slBaseGrid
 Imports Syvoza.slTools
 Imports colTypeDef = Syvoza.slCommun.cGridColDesc.gridColType
 
-Public Class frmBaseESStock
+Public MustInherit Class frmBaseESStock
   ''' <summary>
   ''' Values are grid column indexes and must follow the order of myColList. Bidon fills the Stock
   ''' slot of the new shelf block, so that block keeps the same offsets as the others.
@@ -93,6 +93,17 @@ Public Class frmBaseESStock
 
   Private _isAutoFilled As Boolean  'Dis si le grid est rempli
   Protected log As String
+#End Region
+
+#Region "Membres propres aux formulaires d'entrée et de sortie"
+  ' Secteurs où chercher les étagères (Nothing : tout le dépôt)
+  Protected MustOverride Function GetListSecteurs() As List(Of Integer)
+  ' Etagères proposées pour l'article, avec la quantité répartie
+  Protected MustOverride Function GetListEtageres(ByVal sectList As List(Of Integer), ByVal idArt As Long, ByVal qtt As Decimal, ByRef log As String) As List(Of EtagereES)
+  ' Remplissage automatique des étagères à l'ouverture
+  Protected MustOverride Function AutoFillEtageres() As Boolean
+  ' Dialogue des options de remplissage
+  Protected MustOverride Sub DisplayFillOptions()
 #End Region
 
 #Region "Gestion Affichage et chargement de la grille"

@@ -133,6 +133,34 @@ Public Class frmDetailMouvement
 
     End Function
 
+    ''' <summary>
+    ''' Remplit la grille avec les lignes du mouvement.
+    ''' </summary>
+    Protected Overrides Function FillGrid() As Integer
+        Dim n As Integer = 0
+        Using dc As New dcEntrepotDataContext(Syvoza.slConnect.defs.gDBConfigMgr.cxString)
+            For Each item In (From i In dc.MouvementEntrepotItems Where i.idMouvement = mvt.Id Order By i.id).ToList
+                Dim r As Row = fgResult.Rows.Add()
+                If item.idStockage.HasValue AndAlso item.idStockage.Value <> 0 Then
+                    Dim idSto As Integer = item.idStockage.Value
+                    r(colDef.codeSto) = dc.EtagereEntrepots.First(Function(e) e.Id = idSto).Code
+                    r(colDef.idStockage) = idSto
+                End If
+                r(colDef.codeEtag) = item.EtagereEntrepot.Code
+                r(colDef.idEtagere) = item.idEtagere
+                r(colDef.idArt) = item.idArt
+                Dim ean As String = ""
+                r(colDef.desc) = cArtInfo.GetArtInfo(item.idArt, EAN:=ean)
+                r(colDef.EAN) = ean
+                r(colDef.qtt) = item.qtt
+                If item.idMouvementOrig.HasValue Then r(colDef.NumMvtOrig) = item.idMouvementOrig.Value
+                r(colDef.id) = item.id
+                n += 1
+            Next
+        End Using
+        Return n
+    End Function
+
     Protected Overrides Sub PrepareGrid()
         If EditMode Then
             fgAllowEdit = True

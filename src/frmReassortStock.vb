@@ -251,7 +251,7 @@ Public Class frmReassortStock
     Private Sub ValidateMouvement()
         Dim mvt As New MouvementEntrepot With {
             .Nom = tbDescription.Text,
-            .TypeMouvement = TypeMouvementEnum.Interne,
+            .TypeMouvement = MvtType.Interne,
             .DateCreation = Now}
 
         For row As Integer = firstDataRow To lastDataRow

@@ -5,6 +5,7 @@ Public Enum MvtType As Byte
     Entree = 0
     Sortie = 1
     Interne = 2
+    Topage = 3
 End Enum
 
 Public Enum ElemType
