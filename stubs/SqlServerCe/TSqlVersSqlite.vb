@@ -1,5 +1,4 @@
 ' Stand-in : partie du moteur SQL Server Compact qui comprend le T-SQL ; réécrit en SQLite ce que LINQ to SQL (mode Compact) et les scripts de schéma envoient.
-Imports System.Text
 Imports System.Text.RegularExpressions
 
 Namespace System.Data.SqlServerCe
