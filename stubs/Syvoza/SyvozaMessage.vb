@@ -30,35 +30,46 @@ Namespace Syvoza.slTools
                 frm.MinimizeBox = False
                 frm.MaximizeBox = False
                 frm.ShowInTaskbar = False
-                frm.AutoSize = True
-                frm.AutoSizeMode = AutoSizeMode.GrowAndShrink
-                frm.Padding = New Padding(10)
-
-                Dim table As New TableLayoutPanel With {.AutoSize = True, .ColumnCount = 2, .RowCount = 2}
+                ' Icône à gauche, texte à droite, boutons alignés à droite en dessous.
+                Dim x As Integer = 12
+                Dim bas As Integer = 12
                 Dim img As Icon = IconOf(icon)
                 If img IsNot Nothing Then
-                    table.Controls.Add(New PictureBox With {.Image = img.ToBitmap(), .Size = New Size(32, 32), .Margin = New Padding(0, 0, 10, 0)}, 0, 0)
+                    frm.Controls.Add(New PictureBox With {.Image = img.ToBitmap(), .Bounds = New Rectangle(12, 12, 32, 32)})
+                    x = 54
+                    bas = 44
                 End If
-                table.Controls.Add(New Label With {.Name = "lblText", .Text = text, .AutoSize = True, .MaximumSize = New Size(450, 0), .Margin = New Padding(0, 0, 0, 10)}, 1, 0)
+                Dim taille As Size = TextRenderer.MeasureText(text, frm.Font, New Size(450, 0), TextFormatFlags.WordBreak)
+                frm.Controls.Add(New Label With {.Name = "lblText", .Text = text, .Bounds = New Rectangle(x, 12, taille.Width + 4, taille.Height)})
+                bas = Math.Max(bas, 12 + taille.Height)
 
-                Dim pnl As New FlowLayoutPanel With {.AutoSize = True, .FlowDirection = FlowDirection.RightToLeft, .Anchor = AnchorStyles.Right}
+                Dim boutons As New List(Of Button)
                 Select Case buttons
                     Case SyvozaMessageBoxButtons.OK
-                        frm.AcceptButton = AddButton(pnl, "OK", DialogResult.OK)
-                        frm.CancelButton = frm.AcceptButton
+                        boutons.Add(NewButton("OK", DialogResult.OK))
                     Case SyvozaMessageBoxButtons.OKCancel
-                        frm.CancelButton = AddButton(pnl, "Annuler", DialogResult.Cancel)
-                        frm.AcceptButton = AddButton(pnl, "OK", DialogResult.OK)
+                        boutons.Add(NewButton("OK", DialogResult.OK))
+                        boutons.Add(NewButton("Annuler", DialogResult.Cancel))
                     Case SyvozaMessageBoxButtons.YesNo
-                        AddButton(pnl, "Non", DialogResult.No)
-                        frm.AcceptButton = AddButton(pnl, "Oui", DialogResult.Yes)
+                        boutons.Add(NewButton("Oui", DialogResult.Yes))
+                        boutons.Add(NewButton("Non", DialogResult.No))
                     Case SyvozaMessageBoxButtons.YesNoCancel
-                        frm.CancelButton = AddButton(pnl, "Annuler", DialogResult.Cancel)
-                        AddButton(pnl, "Non", DialogResult.No)
-                        frm.AcceptButton = AddButton(pnl, "Oui", DialogResult.Yes)
+                        boutons.Add(NewButton("Oui", DialogResult.Yes))
+                        boutons.Add(NewButton("Non", DialogResult.No))
+                        boutons.Add(NewButton("Annuler", DialogResult.Cancel))
                 End Select
-                table.Controls.Add(pnl, 1, 1)
-                frm.Controls.Add(table)
+                Dim largeurBoutons As Integer = boutons.Count * 86 - 6
+                Dim largeur As Integer = Math.Max(x + taille.Width + 16, largeurBoutons + 24)
+                Dim bx As Integer = largeur - 12 - largeurBoutons
+                For Each bt In boutons
+                    bt.Location = New Point(bx, bas + 14)
+                    frm.Controls.Add(bt)
+                    bx += 86
+                Next
+                frm.ClientSize = New Size(largeur, bas + 14 + 26 + 12)
+                frm.AcceptButton = boutons(0)
+                frm.ActiveControl = boutons(0)
+                If boutons.Last.DialogResult = DialogResult.Cancel OrElse boutons.Count = 1 Then frm.CancelButton = boutons.Last
 
                 Dim res As DialogResult = frm.ShowDialog()
                 ' Fermée par la case de fermeture sans bouton Annuler : on répond Non ou OK.
@@ -68,10 +79,8 @@ Namespace Syvoza.slTools
             End Using
         End Function
 
-        Private Shared Function AddButton(ByVal pnl As FlowLayoutPanel, ByVal caption As String, ByVal result As DialogResult) As Button
-            Dim bt As New Button With {.Text = caption, .Name = "bt" & result.ToString(), .DialogResult = result, .Size = New Size(80, 26)}
-            pnl.Controls.Add(bt)
-            Return bt
+        Private Shared Function NewButton(ByVal caption As String, ByVal result As DialogResult) As Button
+            Return New Button With {.Text = caption, .Name = "bt" & result.ToString(), .DialogResult = result, .Size = New Size(80, 26)}
         End Function
 
         Private Shared Function IconOf(ByVal icon As MessageBoxIcon) As Icon

@@ -15,6 +15,7 @@ Namespace Syvoza.slCommun
         Private _autoCompletion As Boolean
         Private _limitToList As Boolean
         Private _characterCasing As CharacterCasing = CharacterCasing.Normal
+        Private _dernierIndex As Integer = -1
 
         Public Sub New(ByVal container As IContainer)
             MyBase.New()
@@ -121,16 +122,31 @@ Namespace Syvoza.slCommun
             MyBase.OnKeyPress(e)
         End Sub
 
+        Protected Overrides Sub OnSelectedIndexChanged(e As EventArgs)
+            If SelectedIndex >= 0 Then _dernierIndex = SelectedIndex
+            MyBase.OnSelectedIndexChanged(e)
+        End Sub
+
         Protected Overrides Sub OnValidating(e As CancelEventArgs)
-            If _limitToList Then
-                Dim idx As Integer = FindStringExact(Text)
-                If idx >= 0 Then
-                    SelectedIndex = idx
-                ElseIf SelectedIndex >= 0 Then
-                    Text = GetItemText(SelectedItem)
-                End If
-            End If
+            AppliquerLimite()
             MyBase.OnValidating(e)
+        End Sub
+
+        ' Entrée valide le dialogue sans passer par Validating : la limite s'applique avant.
+        Protected Overrides Function ProcessDialogKey(keyData As Keys) As Boolean
+            If keyData = Keys.Enter Then AppliquerLimite()
+            Return MyBase.ProcessDialogKey(keyData)
+        End Function
+
+        ''' <summary>Avec LimitToList, un texte absent de la liste est remplacé par le dernier élément choisi.</summary>
+        Private Sub AppliquerLimite()
+            If Not _limitToList Then Return
+            Dim idx As Integer = FindStringExact(Text)
+            If idx < 0 Then idx = _dernierIndex
+            If idx >= 0 AndAlso idx < Items.Count Then
+                SelectedIndex = idx
+                Text = GetItemText(Items(idx))
+            End If
         End Sub
 
     End Class

@@ -27,7 +27,7 @@ Namespace Syvoza.slBons
         ''' </summary>
         Public Shared Function HasColis(ByVal idBon As Integer, ByVal flag As Boolean) As Boolean
             Using cx = cHostDb.OpenConnection()
-                Return Convert.ToInt64(cHostDb.CreateCommand(cx, "SELECT COUNT(*) FROM LigneLivrColis WHERE idLivraison = @id", "@id", idBon).ExecuteScalar()) > 0
+                Return Convert.ToInt64(cHostDb.CreateCommand(cx, "SELECT COUNT(*) FROM LigneLivrColis WHERE idBon = @id", "@id", idBon).ExecuteScalar()) > 0
             End Using
         End Function
 

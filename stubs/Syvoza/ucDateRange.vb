@@ -54,13 +54,12 @@ Namespace Syvoza.slCommun
             End Set
         End Property
 
-        ' Titre en haut, les deux dates côte à côte en dessous.
+        ' Titre en haut, la date de début puis la date de fin en dessous ; la hauteur suit le contenu.
         Protected Overrides Sub OnLayout(e As LayoutEventArgs)
             MyBase.OnLayout(e)
-            Dim y As Integer = lblTitle.Bottom + 2
-            Dim w As Integer = (ClientSize.Width - 2) \ 2
-            dtStart.SetBounds(0, y, w, dtStart.Height)
-            dtEnd.SetBounds(w + 2, y, ClientSize.Width - w - 2, dtEnd.Height)
+            dtStart.SetBounds(0, lblTitle.Bottom + 2, ClientSize.Width, dtStart.Height)
+            dtEnd.SetBounds(0, dtStart.Bottom + 2, ClientSize.Width, dtEnd.Height)
+            If ClientSize.Height < dtEnd.Bottom Then ClientSize = New Size(ClientSize.Width, dtEnd.Bottom)
         End Sub
 
     End Class
