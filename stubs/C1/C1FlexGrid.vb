@@ -505,7 +505,8 @@ Namespace C1.Win.C1FlexGrid
 
         Private Function IsCheckCell(ByVal row As Integer, ByVal col As Integer) As Boolean
             If row < Rows.Fixed Then Return False
-            Return Cols(col).DataType Is GetType(Boolean) OrElse TypeOf Me(row, col) Is Boolean
+            ' Les lignes gelées (ligne de total) n'ont de case que si elles portent un booléen.
+            Return TypeOf Me(row, col) Is Boolean OrElse (Cols(col).DataType Is GetType(Boolean) AndAlso row >= PinnedRows)
         End Function
 
         Private Shared Function IsNumber(ByVal v As Object) As Boolean

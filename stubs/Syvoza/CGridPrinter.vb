@@ -83,8 +83,13 @@ Namespace Syvoza.slBaseGrid
             lines.Add("")
             For r As Integer = 0 To _grid.Rows.Count - 1
                 Dim cells As New List(Of String)
+                Dim previous As String = Nothing
                 For c As Integer = 0 To _grid.Cols.Count - 1
-                    If _grid.Cols(c).Visible Then cells.Add(CellText(r, c))
+                    If Not _grid.Cols(c).Visible Then Continue For
+                    Dim t As String = CellText(r, c)
+                    ' Une ligne fusionnée ne répète pas son texte.
+                    cells.Add(If(_grid.Rows(r).AllowMerging AndAlso t <> "" AndAlso t = previous, "", t))
+                    previous = t
                 Next
                 lines.Add(String.Join(vbTab, cells))
             Next
