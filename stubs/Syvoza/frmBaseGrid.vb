@@ -49,6 +49,8 @@ Namespace Syvoza.slBaseGrid
         Protected ReadOnly Property cp As CGridPrinter
 
         Private _lastRow As Integer = -1
+        ' La grille est bâtie (PrepareGrid) : les changements de ligne sont transmis.
+        Private _gridReady As Boolean
 
         Public Sub New()
             szDialog = New C1.Win.C1Sizer.C1Sizer()
@@ -207,6 +209,7 @@ Namespace Syvoza.slBaseGrid
                     End With
                 End If
             End With
+            _gridReady = True
         End Sub
 
         Private Shared Function ColDataType(ByVal t As colType) As Type
@@ -279,6 +282,9 @@ Namespace Syvoza.slBaseGrid
             Finally
                 Cursor = Cursors.Default
             End Try
+            ' Les lignes ont changé : la ligne courante est à reprendre.
+            _lastRow = fgResult.Row
+            ChangeRowPosition()
             PostProcessSearch()
         End Sub
 
@@ -345,7 +351,7 @@ Namespace Syvoza.slBaseGrid
         End Sub
 
         Private Sub fgResult_RowColChange(ByVal sender As Object, ByVal e As EventArgs) Handles fgResult.RowColChange
-            If fgResult.Row = _lastRow Then Return
+            If Not _gridReady OrElse fgResult.Row = _lastRow Then Return
             _lastRow = fgResult.Row
             ChangeRowPosition()
         End Sub
