@@ -388,6 +388,12 @@ Namespace Syvoza.slBaseGrid
             End Try
         End Sub
 
+        ''' <summary>Pendant l'édition d'une cellule, les touches vont à l'éditeur seul, pas aux raccourcis de la fiche.</summary>
+        Protected Overrides Function ProcessKeyPreview(ByRef m As Message) As Boolean
+            If fgResult.Editor IsNot Nothing Then Return False
+            Return MyBase.ProcessKeyPreview(m)
+        End Function
+
         Private Sub btClose_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btClose.Click
             Close()
         End Sub
