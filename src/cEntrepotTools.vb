@@ -78,6 +78,8 @@ Public Class cEntrepotTools
             For Each a In dc.AlleeEntrepots.Where(Function(x) x.IdSecteur = id)
                 a.IdSecteur = 1
             Next
+            ' Les allées sont déplacées avant la suppression du secteur
+            dc.SubmitChanges()
             dc.SecteurEntrepot.DeleteOnSubmit(dc.SecteurEntrepot.First(Function(s) s.Id = id))
             dc.SubmitChanges()
         End Using

@@ -141,7 +141,9 @@ Public Class frmStockEntrepot
     ''' </summary>
     Private Function FillGridConsult() As Integer
         Using dc As New dcEntrepotDataContext(gDBConfigMgr.cxString)
-            Dim req = From rg In dc.RangementEntrepots Join art In dc.Articles On rg.idArt Equals art.id
+            Dim req = From rg In dc.RangementEntrepots
+                      Group Join art In dc.Articles On rg.idArt Equals art.id Into arts = Group
+                      From art In arts.DefaultIfEmpty()
                       Where rg.EtagereEntrepot.RangeeEntrepot.AlleeEntrepot.IdSecteur = _currentSecteur
                       Select rg, art
             If tbAllee.Text.Length <> 0 Then req = req.Where(Function(x) x.rg.EtagereEntrepot.RangeeEntrepot.AlleeEntrepot.Code = tbAllee.Text)
@@ -155,7 +157,7 @@ Public Class frmStockEntrepot
 
             Dim lignes = req.ToList
             Return AfficheStock(dc, lignes.Select(Function(x) x.rg).ToList,
-                                lignes.ToDictionary(Function(x) x.rg.id, Function(x) If(String.IsNullOrEmpty(x.art.ean), x.art.code, x.art.ean)),
+                                lignes.ToDictionary(Function(x) x.rg.id, Function(x) CodeArticle(x.art)),
                                 False)
         End Using
     End Function
@@ -165,11 +167,13 @@ Public Class frmStockEntrepot
     ''' </summary>
     Private Function FillGridEdit() As Integer
         Using dc As New dcEntrepotDataContext(gDBConfigMgr.cxString)
-            Dim lignes = (From rg In dc.RangementEntrepots Join art In dc.Articles On rg.idArt Equals art.id
+            Dim lignes = (From rg In dc.RangementEntrepots
+                          Group Join art In dc.Articles On rg.idArt Equals art.id Into arts = Group
+                          From art In arts.DefaultIfEmpty()
                           Where rg.EtagereEntrepot.RangeeEntrepot.AlleeEntrepot.IdSecteur = _currentSecteur
                           Select rg, art).ToList
             Return AfficheStock(dc, lignes.Select(Function(x) x.rg).ToList,
-                                lignes.ToDictionary(Function(x) x.rg.id, Function(x) If(String.IsNullOrEmpty(x.art.ean), x.art.code, x.art.ean)),
+                                lignes.ToDictionary(Function(x) x.rg.id, Function(x) CodeArticle(x.art)),
                                 True)
         End Using
     End Function
@@ -244,6 +248,13 @@ Public Class frmStockEntrepot
         fgResult(totalRow, colDef.Qtt) = rangements.Sum(Function(x) x.qtt)
         StyleLigne(totalRow, styleTotal)
         Return nbLignes
+    End Function
+
+    ' Code EAN de l'article, sinon son code (vide pour un article absent de la table des articles)
+    Private Shared Function CodeArticle(ByVal art As Article) As String
+        If art Is Nothing Then Return ""
+        If String.IsNullOrEmpty(art.ean) Then Return art.code
+        Return art.ean
     End Function
 
     Private Sub StyleLigne(ByVal r As Integer, ByVal style As CellStyle)
