@@ -10,7 +10,8 @@ Namespace C1.Win.C1Sizer
 
     ''' <summary>
     ''' Panneau qui, en mode Grid, suit la taille de la fiche : le plus grand contrôle (la grille)
-    ''' s'étire, les contrôles placés sous lui descendent, ceux de la moitié droite glissent à droite.
+    ''' s'étire, les contrôles placés sous lui descendent (à droite pour ceux de la moitié droite),
+    ''' ceux placés à sa droite glissent à droite, ceux au-dessus restent en place.
     ''' La disposition de référence est celle de la première apparition.
     ''' </summary>
     Public Class C1Sizer
@@ -54,8 +55,10 @@ Namespace C1.Win.C1Sizer
                 If ctl Is _main Then
                     ctl.Bounds = New Rectangle(b.X, b.Y, Math.Max(50, b.Width + dx), Math.Max(50, b.Height + dy))
                 Else
-                    Dim x As Integer = b.X + If(b.X + b.Width \ 2 > _refSize.Width \ 2, dx, 0)
-                    Dim y As Integer = b.Y + If(_main IsNot Nothing AndAlso b.Y >= mainRef.Bottom, dy, 0)
+                    Dim below As Boolean = _main IsNot Nothing AndAlso b.Y >= mainRef.Bottom
+                    Dim right As Boolean = _main IsNot Nothing AndAlso b.X >= mainRef.Right
+                    Dim x As Integer = b.X + If(right OrElse (below AndAlso b.X + b.Width \ 2 > _refSize.Width \ 2), dx, 0)
+                    Dim y As Integer = b.Y + If(below, dy, 0)
                     ctl.Location = New Point(x, y)
                 End If
             Next
