@@ -24,7 +24,8 @@ Public MustInherit Class BaseTest
         moteur.ExecuteScript(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "HostTables.sql"))
         moteur.ExecuteScript(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Entrepot.sql"))
         Syvoza.slCommun.defs.gConfigDir = Dossier
-        extEntrepot.Defs.cfgEntrepot = New extEntrepot.CEntrepotConfig()
+        ' Defs garde la config lue : l'oublier fait relire (défauts) celle du nouveau dossier.
+        GetType(extEntrepot.Defs).GetField("_cfgEntrepot", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Nothing)
     End Sub
 
     ''' <summary>
@@ -57,6 +58,7 @@ End Class
 ''' Pilote un formulaire modal : pendant que sa boucle modale tourne, un Timer joue les étapes une à
 ''' une sur le dernier formulaire ouvert (une étape peut en ouvrir un autre, les suivantes jouent
 ''' dessus). Passé le délai, tout est fermé et le test échoue au lieu de rester bloqué.
+''' show appelle ShowDialog sur le type de la fiche (les fiches à grille de l'hôte ont le leur).
 ''' </summary>
 Public Module Modal
     Public DelaiSecondes As Integer = 30
@@ -124,12 +126,15 @@ Public Module Modal
                End Sub
     End Function
 
-    ''' <summary>Champ d'un objet par son nom, même privé (contrôles du concepteur...).</summary>
+    ''' <summary>Champ ou propriété d'un objet par son nom, même privé (contrôles WithEvents...).</summary>
     Public Function Champ(o As Object, nom As String) As Object
+        Const tous = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.DeclaredOnly
         Dim t = o.GetType()
         While t IsNot Nothing
-            Dim fi = t.GetField(nom, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.DeclaredOnly)
+            Dim fi = t.GetField(nom, tous)
             If fi IsNot Nothing Then Return fi.GetValue(o)
+            Dim pi = t.GetProperty(nom, tous)
+            If pi IsNot Nothing Then Return pi.GetValue(o)
             t = t.BaseType
         End While
         Throw New MissingFieldException(o.GetType().Name, nom)

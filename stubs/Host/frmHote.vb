@@ -14,13 +14,13 @@ Public Class frmHote
         Size = New Size(800, 500)
         Dim menu As New MenuStrip()
         Dim mnuEntrepot As New ToolStripMenuItem("&Entrepôt")
-        mnuEntrepot.DropDownItems.Add("&Agencement", Nothing, Sub() Ouvrir(Sub() Montrer(New frmAgencement())))
-        mnuEntrepot.DropDownItems.Add("&Stock de l'entrepôt", Nothing, Sub() Ouvrir(Sub() Montrer(New frmStockEntrepot())))
-        mnuEntrepot.DropDownItems.Add("&Initialisation du stock", Nothing, Sub() Ouvrir(Sub() Montrer(New frmStockEntrepot() With {.InitMode = True})))
-        mnuEntrepot.DropDownItems.Add("&Mouvements", Nothing, Sub() Ouvrir(Sub() Montrer(New frmMouvement())))
-        mnuEntrepot.DropDownItems.Add("&Réassort picking", Nothing, Sub() Ouvrir(Sub() Montrer(New frmReassortStock())))
-        mnuEntrepot.DropDownItems.Add("&Options", Nothing, Sub() Ouvrir(Sub() Montrer(New frmOptions())))
-        mnuEntrepot.DropDownItems.Add("A&ccès mobiles", Nothing, Sub() Ouvrir(Sub() Montrer(New frmAccesMobile())))
+        mnuEntrepot.DropDownItems.Add("&Agencement", Nothing, Sub() Ouvrir(AddressOf Agencement))
+        mnuEntrepot.DropDownItems.Add("&Stock de l'entrepôt", Nothing, Sub() Ouvrir(AddressOf StockEntrepot))
+        mnuEntrepot.DropDownItems.Add("&Initialisation du stock", Nothing, Sub() Ouvrir(AddressOf InitialisationStock))
+        mnuEntrepot.DropDownItems.Add("&Mouvements", Nothing, Sub() Ouvrir(AddressOf Mouvements))
+        mnuEntrepot.DropDownItems.Add("&Réassort picking", Nothing, Sub() Ouvrir(AddressOf Reassort))
+        mnuEntrepot.DropDownItems.Add("&Options", Nothing, Sub() Ouvrir(AddressOf Options))
+        mnuEntrepot.DropDownItems.Add("A&ccès mobiles", Nothing, Sub() Ouvrir(AddressOf AccesMobiles))
         Dim mnuBons As New ToolStripMenuItem("&Bons de livraison")
         mnuBons.DropDownItems.Add("&Valider un bon…", Nothing, Sub() Ouvrir(AddressOf ValiderBon))
         mnuBons.DropDownItems.Add("&Modifier une ligne de bon…", Nothing, Sub() Ouvrir(AddressOf ModifierLigne))
@@ -42,8 +42,45 @@ Public Class frmHote
         End Try
     End Sub
 
-    Private Sub Montrer(f As Form)
-        Using f
+    ' Chaque écran est appelé par son propre type : les fiches à grille de l'hôte ont leur ShowDialog.
+    Private Sub Agencement()
+        Using f As New frmAgencement()
+            f.ShowDialog()
+        End Using
+    End Sub
+
+    Private Sub StockEntrepot()
+        Using f As New frmStockEntrepot()
+            f.ShowDialog()
+        End Using
+    End Sub
+
+    Private Sub InitialisationStock()
+        Using f As New frmStockEntrepot() With {.InitMode = True}
+            f.ShowDialog()
+        End Using
+    End Sub
+
+    Private Sub Mouvements()
+        Using f As New frmMouvement()
+            f.ShowDialog()
+        End Using
+    End Sub
+
+    Private Sub Reassort()
+        Using f As New frmReassortStock()
+            f.ShowDialog()
+        End Using
+    End Sub
+
+    Private Sub Options()
+        Using f As New frmOptions()
+            f.ShowDialog()
+        End Using
+    End Sub
+
+    Private Sub AccesMobiles()
+        Using f As New frmAccesMobile()
             f.ShowDialog()
         End Using
     End Sub
