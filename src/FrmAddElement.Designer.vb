@@ -87,7 +87,6 @@ Partial Class FrmAddElement
         '
         'btOK
         '
-        Me.btOK.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.btOK.Location = New System.Drawing.Point(156, 126)
         Me.btOK.Name = "btOK"
         Me.btOK.Size = New System.Drawing.Size(95, 33)

@@ -30,11 +30,15 @@ Public Class FrmAddElement
         Return MyBase.ShowDialog()
     End Function
 
+    ''' <summary>
+    ''' Le bouton OK n'a pas de DialogResult : il n'est donné qu'une fois l'élément enregistré,
+    ''' pour qu'un refus laisse le dialogue ouvert (sous Mono, un bouton à DialogResult ferme le
+    ''' dialogue avant son Click).
+    ''' </summary>
     Private Sub btOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btOK.Click
         Dim code As String = tbCode.Text.Trim()
         If code = "" Then
             SyvozaMessage.Show("Le code est obligatoire", "Agencement")
-            DialogResult = Windows.Forms.DialogResult.None
             Exit Sub
         End If
 
@@ -68,11 +72,11 @@ Public Class FrmAddElement
             If existe Then
                 ' Le dialogue reste ouvert pour saisir un autre code.
                 SyvozaMessage.Show("Ce code existe déjà", "Agencement")
-                DialogResult = Windows.Forms.DialogResult.None
                 Exit Sub
             End If
             dc.SubmitChanges()
         End Using
+        DialogResult = Windows.Forms.DialogResult.OK
     End Sub
 
 End Class

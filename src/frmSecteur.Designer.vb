@@ -76,7 +76,6 @@ Partial Class frmSecteur
         '
         'btOK
         '
-        Me.btOK.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.btOK.Location = New System.Drawing.Point(186, 98)
         Me.btOK.Name = "btOK"
         Me.btOK.Size = New System.Drawing.Size(95, 33)

@@ -28,11 +28,15 @@ Public Class frmSecteur
         Return MyBase.ShowDialog()
     End Function
 
+    ''' <summary>
+    ''' Le bouton OK n'a pas de DialogResult : il n'est donné qu'une fois le secteur enregistré,
+    ''' pour qu'un refus laisse le dialogue ouvert (sous Mono, un bouton à DialogResult ferme le
+    ''' dialogue avant son Click).
+    ''' </summary>
     Private Sub btOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btOK.Click
         ' Le nom est ce qu'affiche la liste des secteurs : il ne peut pas être vide.
         If tbNom.Text.Trim() = "" Then
             SyvozaMessage.Show("Le nom du secteur est obligatoire", "Secteur")
-            DialogResult = Windows.Forms.DialogResult.None
             Exit Sub
         End If
 
@@ -49,6 +53,7 @@ Public Class frmSecteur
             s.Nom = tbNom.Text.Trim()
             dc.SubmitChanges()
         End Using
+        DialogResult = Windows.Forms.DialogResult.OK
     End Sub
 
 End Class
