@@ -89,7 +89,7 @@ Public Class frmHote
     ''' Validation d'un bon entier.
     ''' </summary>
     Private Sub ValiderBon()
-        Dim idBon As String = cTools.GetInput("N° (id) du bon", 10, "")
+        Dim idBon As String = cTools.GetInput("Id du bon", 10, "")
         If String.IsNullOrEmpty(idBon) Then Return
         gestStock.PrepareEntrepotUpdateFromBL(CInt(idBon))
         gestStock.ProcessEntrepotUpdate()
