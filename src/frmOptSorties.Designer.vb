@@ -61,9 +61,9 @@ Partial Class frmOptSorties
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.CancelButton = Me.btCancel
         Me.ClientSize = New System.Drawing.Size(644, 227)
-        Me.Controls.Add(Me.UcOptSorties1)
         Me.Controls.Add(Me.btCancel)
         Me.Controls.Add(Me.btOK)
+        Me.Controls.Add(Me.UcOptSorties1)
         Me.Name = "frmOptSorties"
         Me.Text = "Options de sorties de stocks de l'entrepôt"
         Me.ResumeLayout(False)

@@ -50,8 +50,7 @@ Partial Class ucOptEntrees
         '
         'ucOptEntrees
         '
-        Me.AutoScaleDimensions = New System.Drawing.SizeF(9.0!, 20.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Inherit
         Me.Controls.Add(Me.GroupBox1)
         Me.Name = "ucOptEntrees"
         Me.Size = New System.Drawing.Size(566, 140)
