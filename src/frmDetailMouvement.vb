@@ -125,6 +125,8 @@ Public Class frmDetailMouvement
         If EditMode Then
             pnlEdit.Enabled = True
             chkApplyStock.Visible = mvt.Termine
+        Else
+            pnlEdit.Enabled = False
         End If
 
         AutoSearch = True
@@ -246,7 +248,7 @@ Public Class frmDetailMouvement
 
     Protected Overrides Sub DoubleClickGrid(ByVal r As Integer, ByVal c As Integer)
         'Empêcher de modif la ligne de somme
-        If fgResult(r, c) Is Nothing Then Return
+        If fgResult(r, c) Is Nothing OrElse Not EditMode Then Return
 
         Dim idEtag As Integer
         Dim code As String
@@ -273,24 +275,25 @@ Public Class frmDetailMouvement
 
             Using dc As New dcEntrepotDataContext(Syvoza.slConnect.defs.gDBConfigMgr.cxString)
                 'Maj du N°Etagère dans le mvt de stock concerné
-                dc.MouvementEntrepotItems.First(Function(f) f.id = CInt(fgResult(r, colDef.id))).idEtagere = idEtag
+                Dim item As MouvementEntrepotItem = dc.MouvementEntrepotItems.First(Function(f) f.id = CInt(fgResult(r, colDef.id)))
+                If c = colDef.codeSto Then item.idStockage = idEtag Else item.idEtagere = idEtag
 
                 If ApplyStock Then
-                    Dim c1 As Integer = CInt(IIf(mvt.TypeMouvement = 1, 1, -1))
+                    Dim c1 As Integer = CInt(IIf(mvt.TypeMouvement = 1, -1, 1))
                     Dim s As RangementEntrepot
 
-                    If c = colDef.codeSto Then c1 -= c1
+                    If c = colDef.codeSto Then c1 = -c1
 
                     If c = colDef.codeEtag Then
                         s = dc.RangementEntrepots.First(Function(f) f.idEtag = idEtagOrig And f.idArt = idArt)
 
-                        'Le stock de l'étagère de déstockage augmente en cas d'entrée, diminue en cas de sortie
+                        'L'étagère d'origine rend ce que le mouvement lui a donné (entrée) ou reprend ce qu'il lui a pris (sortie)
                         s.qtt -= c1 * qtt
 
                     Else
                         s = dc.RangementEntrepots.First(Function(f) f.idEtag = idStockage And f.idArt = idArt)
 
-                        'Le stock de l'étagère de destockage diminue en cas d'entrée, augmente en cas de sortie
+                        'L'étagère de stockage d'origine reprend ce que le mouvement lui a pris
                         s.qtt -= c1 * qtt
 
                     End If
