@@ -1,0 +1,257 @@
+Imports System.Reflection
+Imports Xunit
+Imports C1.Win.C1FlexGrid
+Imports extEntrepot
+Imports Col = extEntrepot.frmAgencement.ColDef
+
+''' <summary>
+''' Agencement (frmAgencement) : arbre d'un secteur, secteurs, ajout, renommage, suppression,
+''' picking ; puis les règles de renommage et de suppression de cEntrepotTools.
+''' Chaque test part de l'allée A (id 1), sa rangée 01 (id 1), ses étagères A011 (id 1, picking,
+''' EAN) et A012 (id 2) dans le secteur 1.
+''' </summary>
+Public Class AgencementTests
+    Inherits BaseTest
+
+    Public Sub New()
+        Ajoute("AlleeEntrepot", "Code, IdSecteur", "A", 1)
+        Ajoute("RangeeEntrepot", "Code, IdAllee", "01", 1)
+        Ajoute("EtagereEntrepot", "Code, EAN, Picking, IdRangee", "A011", "3700000000011", True, 1)
+        Ajoute("EtagereEntrepot", "Code, EAN, Picking, IdRangee", "A012", Nothing, False, 1)
+    End Sub
+
+    ''' <summary>Insère une ligne (valeurs en paramètres) et rend son id.</summary>
+    Private Function Ajoute(table As String, colonnes As String, ParamArray valeurs As Object()) As Integer
+        Sql(String.Format("INSERT INTO {0} ({1}) VALUES ({2})", table, colonnes, String.Join(", ", valeurs.Select(Function(v, i) "@p" & i))), valeurs)
+        Return CInt(Sql("SELECT MAX(Id) FROM " & table))
+    End Function
+
+    Private Shared Function Grille(f As Form) As C1FlexGrid
+        Return CType(Champ(f, "fgResult"), C1FlexGrid)
+    End Function
+
+    ''' <summary>Choisit un article du menu contextuel ouvert sur la ligne (celle que HandleContextMenu retient).</summary>
+    Private Shared Sub Menu(f As Form, ligne As Integer, gestionnaire As String)
+        GetType(frmAgencement).GetField("_rowMenu", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, ligne)
+        Appeler(f, gestionnaire, Nothing, EventArgs.Empty)
+    End Sub
+
+    ''' <summary>Étape : tape le code dans FrmAddElement puis clique OK.</summary>
+    Private Shared Function Code(texte As String) As Action(Of Form)
+        Return Sub(d)
+                   Find(Of TextBox)(d, Function(t) t.Name = "tbCode").Text = texte
+                   Click("OK")(d)
+               End Sub
+    End Function
+
+    Private Shared Function Texte(f As Form) As String
+        Return Find(Of Label)(f, Function(l) l.Name = "lblText").Text
+    End Function
+
+    <Fact>
+    Public Sub ArbreDesAlleesRangeesEtageresDuSecteur()
+        Dim s2 = Ajoute("SecteurEntrepot", "Code, Nom, IdDepot", "2", "Réserve", 1)
+        Ajoute("AlleeEntrepot", "Code, IdSecteur", "Z", s2)
+        Dim lignes As New List(Of Object())
+        Dim styles As New List(Of Object)
+        Using f As New frmAgencement()
+            Modal.Run(Function() f.ShowDialog(),
+                      Sub(x)
+                          Dim g = Grille(x)
+                          For r = 1 To g.Rows.Count - 1
+                              lignes.Add(Enumerable.Range(0, Col.LastCol).Select(Function(c) g(r, c)).ToArray())
+                              Dim st = CType(Champ(g.Rows(r), "_styles"), CellStyle())
+                              styles.Add(If(st.Length > 0, st(0), Nothing))
+                          Next
+                          Assert.Same(Champ(x, "styleAllee"), styles(0))
+                          Assert.Same(Champ(x, "styleRangee"), styles(1))
+                          x.Close()
+                      End Sub)
+        End Using
+        Assert.Equal(4, lignes.Count)   ' l'allée Z du secteur 2 n'y est pas
+        Assert.Equal({"A", Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, 1, Nothing, "A"}, lignes(0))
+        Assert.Equal({Nothing, "01", Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, 1, 1, "01"}, lignes(1))
+        Assert.Equal({Nothing, Nothing, "1", "A011", "3700000000011", True, Nothing, 1, 1, 1, Nothing}, lignes(2))
+        Assert.Equal({"2", "A012", False, 2}, {lignes(3)(Col.Hauteur), lignes(3)(Col.Code), lignes(3)(Col.Picking), lignes(3)(Col.IdEtagere)})
+        Assert.Null(styles(2))
+    End Sub
+
+    <Fact>
+    Public Sub AjouteModifieEtSupprimeUnSecteur()
+        Dim s2 = Ajoute("SecteurEntrepot", "Code, Nom, IdDepot", "2", "Réserve", 1)
+        Dim z = Ajoute("AlleeEntrepot", "Code, IdSecteur", "Z", s2)
+        Dim nomLu As String = Nothing, refus As String = Nothing
+        Using f As New frmAgencement()
+            Dim cb As ComboBox = Nothing
+            Modal.Run(Function() f.ShowDialog(),
+                      Sub(x)
+                          cb = CType(Champ(x, "cbSecteurs"), ComboBox)
+                          Click("Ajouter")(x)
+                      End Sub,
+                      Sub(d)
+                          Find(Of TextBox)(d, Function(t) t.Name = "tbCode").Text = "3"
+                          Find(Of TextBox)(d, Function(t) t.Name = "tbNom").Text = "Quai"
+                          Click("OK")(d)
+                      End Sub,
+                      Sub(x)
+                          cb.SelectedValue = s2
+                          Click("Modifier")(x)
+                      End Sub,
+                      Sub(d)
+                          nomLu = Find(Of TextBox)(d, Function(t) t.Name = "tbNom").Text
+                          Find(Of TextBox)(d, Function(t) t.Name = "tbNom").Text = "Réserve nord"
+                          Click("OK")(d)
+                      End Sub,
+                      Sub(x)
+                          Assert.Equal(s2, cb.SelectedValue)
+                          Click("Supprimer")(x)
+                          cb.SelectedValue = 1
+                          Click("Supprimer")(x)
+                      End Sub,
+                      Sub(m)
+                          refus = Texte(m)
+                          Click("OK")(m)
+                      End Sub,
+                      Sub(x) x.Close())
+        End Using
+        Assert.Equal("Réserve", nomLu)
+        Assert.Equal("Impossible d'effacer le secteur par défaut", refus)
+        Assert.Equal(2L, Sql("SELECT COUNT(*) FROM SecteurEntrepot WHERE (Id = 1) OR (Code = '3' AND Nom = 'Quai' AND IdDepot = 1)"))
+        Assert.Equal(0L, Sql("SELECT COUNT(*) FROM SecteurEntrepot WHERE Id = @p0", s2))
+        ' Les allées du secteur supprimé passent dans le secteur par défaut.
+        Assert.Equal(1L, Sql("SELECT IdSecteur FROM AlleeEntrepot WHERE Id = @p0", z))
+    End Sub
+
+    <Fact>
+    Public Sub AjouteAlleeRangeeEtagereParLeMenu()
+        Dim refus As String = Nothing, codes As New List(Of String)
+        Using f As New frmAgencement()
+            Modal.Run(Function() f.ShowDialog(),
+                      Sub(x) Menu(x, 1, "mnu_AlleeAdd_Click"),
+                      Code("A"),   ' existe déjà : refusé, le dialogue reste ouvert
+                      Sub(m)
+                          refus = Texte(m)
+                          Click("OK")(m)
+                      End Sub,
+                      Code("B"),
+                      Sub(x) Menu(x, Grille(x).FindRow("B", 1, Col.Allee, False), "mnu_RangeeAdd_Click"),
+                      Code("02"),
+                      Sub(x) Menu(x, Grille(x).FindRow("02", 1, Col.Rangee, False), "mnuEtagereAdd_Click"),
+                      Sub(d)
+                          Find(Of TextBox)(d, Function(t) t.Name = "tbEAN").Text = "3700000000023"
+                          Find(Of CheckBox)(d).Checked = True
+                          Code("3")(d)
+                      End Sub,
+                      Sub(x)
+                          Dim g = Grille(x)
+                          codes.AddRange(Enumerable.Range(1, g.Rows.Count - 1).Select(Function(r) g.GetDataDisplay(r, Col.Allee) & g.GetDataDisplay(r, Col.Rangee) & g.GetDataDisplay(r, Col.Code)))
+                          x.Close()
+                      End Sub)
+        End Using
+        Assert.Equal("Ce code existe déjà", refus)
+        Assert.Equal({"A", "01", "A011", "A012", "B", "02", "B023"}, codes)
+        Assert.Equal(True, Sql("SELECT Picking FROM EtagereEntrepot WHERE Code = 'B023' AND EAN = '3700000000023'"))
+    End Sub
+
+    <Fact>
+    Public Sub RenommeAlleeEtEtagere()
+        Dim refus As String = Nothing
+        Using f As New frmAgencement()
+            Modal.Run(Function() f.ShowDialog(),
+                      Sub(x) Menu(x, 1, "mnuEdit_Click"),
+                      Sub(i) Repondre("C")(i),
+                      Sub(x) Appeler(x, "ZoomGrid", Grille(x).Rows(3)),   ' double-clic sur l'étagère C011
+                      Sub(i) Repondre("2")(i),                            ' C012 existe : refusé
+                      Sub(m)
+                          refus = Texte(m)
+                          Click("OK")(m)
+                      End Sub,
+                      Sub(x) x.Close())
+        End Using
+        Assert.Equal("Erreur lors du renommage. Vérifiez que le code n'existe pas déjà", refus)
+        Assert.Equal("C", Sql("SELECT Code FROM AlleeEntrepot WHERE Id = 1"))
+        Assert.Equal("C011,C012", Sql("SELECT group_concat(Code) FROM (SELECT Code FROM EtagereEntrepot ORDER BY Id)"))
+    End Sub
+
+    <Fact>
+    Public Sub SupprimeEtagereMaisPasAlleeAvecStock()
+        Sql("INSERT INTO RangementEntrepot (idEtag, idArt, qtt, lastChange) VALUES (1, 1, 5, @p0)", New Date(2024, 5, 2))
+        Dim refus As String = Nothing
+        Using f As New frmAgencement()
+            Modal.Run(Function() f.ShowDialog(),
+                      Sub(x)
+                          Menu(x, Grille(x).FindRow("A012", 1, Col.Code, False), "mnuDelete_Click")
+                          Menu(x, 1, "mnuDelete_Click")
+                      End Sub,
+                      Sub(m)
+                          refus = Texte(m)
+                          Click("OK")(m)
+                      End Sub,
+                      Sub(x)
+                          Assert.Equal(-1, Grille(x).FindRow("A012", 1, Col.Code, False))
+                          x.Close()
+                      End Sub)
+        End Using
+        Assert.Equal("Cette allée contient du stock ou est utilisée dans un mouvement de stock", refus)
+        Assert.Equal("A011", Sql("SELECT group_concat(Code) FROM EtagereEntrepot"))
+        Assert.Equal(1L, Sql("SELECT COUNT(*) FROM AlleeEntrepot"))
+    End Sub
+
+    <Fact>
+    Public Sub ClicSurPickingBasculeLEtagere()
+        Dim valeur As Object = Nothing
+        Using f As New frmAgencement()
+            Modal.Run(Function() f.ShowDialog(),
+                      Sub(x)
+                          Dim g = Grille(x)
+                          Dim rc = CType(Appeler(g, "CellRect", 4, Col.Picking), Rectangle)   ' A012, sans picking
+                          Appeler(g, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, rc.X + rc.Width \ 2, rc.Y + rc.Height \ 2, 0))
+                          Appeler(g, "OnClick", EventArgs.Empty)
+                          valeur = g(4, Col.Picking)
+                          x.Close()
+                      End Sub)
+        End Using
+        Assert.Equal(True, valeur)
+        Assert.Equal(True, Sql("SELECT Picking FROM EtagereEntrepot WHERE Id = 2"))
+    End Sub
+
+    <Fact>
+    Public Sub RenommageRefuseUnCodeExistant()
+        Dim rangee2 = Ajoute("RangeeEntrepot", "Code, IdAllee", "02", 1)
+        Dim b = Ajoute("AlleeEntrepot", "Code, IdSecteur", "B", 1)
+        Dim s2 = Ajoute("SecteurEntrepot", "Code, Nom, IdDepot", "2", "Réserve", 1)
+        Dim z = Ajoute("AlleeEntrepot", "Code, IdSecteur", "Z", s2)
+        Dim z01 = Ajoute("RangeeEntrepot", "Code, IdAllee", "01", z)
+        Dim z011 = Ajoute("EtagereEntrepot", "Code, Picking, IdRangee", "Z011", False, z01)
+        Assert.False(cEntrepotTools.RenameAllee(b, "A"))          ' allée A dans le même secteur
+        Assert.False(cEntrepotTools.RenameRangee(rangee2, "01"))  ' rangée 01 dans la même allée
+        Assert.False(cEntrepotTools.RenameEtagere(2, "1"))        ' A011 existe
+        Assert.False(cEntrepotTools.RenameAllee(z, "A"))          ' Z011 deviendrait A011, qui existe dans le dépôt
+        Assert.Equal("B,02,A012,Z", String.Join(",", Sql("SELECT Code FROM AlleeEntrepot WHERE Id = @p0", b),
+                                                      Sql("SELECT Code FROM RangeeEntrepot WHERE Id = @p0", rangee2),
+                                                      Sql("SELECT Code FROM EtagereEntrepot WHERE Id = 2"),
+                                                      Sql("SELECT Code FROM AlleeEntrepot WHERE Id = @p0", z)))
+        ' Un code d'allée n'est unique que dans son secteur : Z devient B et Z011 B011.
+        Assert.True(cEntrepotTools.RenameAllee(z, "B"))
+        Assert.Equal("B011", Sql("SELECT Code FROM EtagereEntrepot WHERE Id = @p0", z011))
+    End Sub
+
+    <Fact>
+    Public Sub SuppressionRefuseeParStockOuLigneDeMouvement()
+        Sql("INSERT INTO RangementEntrepot (idEtag, idArt, qtt, lastChange) VALUES (1, 1, 5, @p0)", New Date(2024, 5, 2))
+        Dim b01 = Ajoute("RangeeEntrepot", "Code, IdAllee", "01", Ajoute("AlleeEntrepot", "Code, IdSecteur", "B", 1))
+        Dim b011 = Ajoute("EtagereEntrepot", "Code, Picking, IdRangee", "B011", False, b01)
+        Dim b012 = Ajoute("EtagereEntrepot", "Code, Picking, IdRangee", "B012", False, b01)
+        Dim b013 = Ajoute("EtagereEntrepot", "Code, Picking, IdRangee", "B013", False, b01)
+        Dim mvt = Ajoute("MouvementEntrepot", "Nom, TypeMouvement, DateCreation, Termine, IsGroupement", "Transfert", 2, New Date(2024, 5, 2), False, False)
+        Ajoute("MouvementEntrepotItem", "idMouvement, idArt, idEtagere, idStockage, qtt", mvt, 1, b011, b012, 3)
+        Assert.False(cEntrepotTools.DeleteEtagere(1))     ' stock
+        Assert.False(cEntrepotTools.DeleteRangee(1))
+        Assert.False(cEntrepotTools.DeleteAllee(1))
+        Assert.False(cEntrepotTools.DeleteEtagere(b011))  ' idEtagere d'une ligne de mouvement
+        Assert.False(cEntrepotTools.DeleteEtagere(b012))  ' idStockage d'une ligne de mouvement
+        Assert.True(cEntrepotTools.DeleteEtagere(b013))
+        Assert.Equal("A011,A012,B011,B012", Sql("SELECT group_concat(Code) FROM (SELECT Code FROM EtagereEntrepot ORDER BY Id)"))
+        Assert.Equal(2L, Sql("SELECT COUNT(*) FROM RangeeEntrepot"))
+    End Sub
+End Class
