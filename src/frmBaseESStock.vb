@@ -265,9 +265,9 @@ Public MustInherit Class frmBaseESStock
       Dim idEtag2 As Integer = gridRow(colDef.idEtag2)
       If idEtag2 Then gridRow(colDef.Qtt2) = etagList.First(Function(f) f.idEtag = idEtag2).qttBon
     End If
-    ' The new shelf is recognised by qttSto equal to Integer.MaxValue. Only the first such entry
-    ' is shown.
-    Dim e As EtagereES = etagList.FirstOrDefault(Function(f) f.qttSto = Integer.MaxValue)
+    ' The new shelf is recognised by qttSto equal to Decimal.MaxValue (EtagereES's default). Only
+    ' the first such entry is shown.
+    Dim e As EtagereES = etagList.FirstOrDefault(Function(f) f.qttSto = Decimal.MaxValue)
     If e IsNot Nothing Then
       gridRow(colDef.idEtagNouvelle) = e.idEtag
       gridRow(colDef.CodeNouvelle) = e.codeEtag
@@ -354,7 +354,7 @@ Public MustInherit Class frmBaseESStock
       ' Mise à jour de la quantité de l'étagère originale à 0 pour libérer le reste
       fgResult(r, colDef.QttNouvelle) = 0
       RowData_UpdateQtt(r, c)
-      ' Déclaration d'une nouvelle étagère d'origine disponible (avec qtt=max int)
+      ' Déclaration d'une nouvelle étagère d'origine disponible (avec qtt=max decimal)
       RowData_AddEtag(r)
       ' Mise à jour de l'id de l'étagère
       fgResult(r, colDef.idEtagNouvelle) = cbEtageres.SelectedValue

@@ -108,9 +108,9 @@ Public Class frmSelectEtagere
             r(colDef.Code) = e.codeEtag
             r(colDef.idEtag) = e.idEtag
             r(colDef.Qtt) = e.qttBon
-            ' A stock of Integer.MaxValue leaves Stock empty, and OK reads an empty Stock as
-            ' unlimited stock.
-            If Not e.qttSto = Integer.MaxValue Then
+            ' A stock of Decimal.MaxValue (a new shelf) leaves Stock empty, and OK reads an empty
+            ' Stock as unlimited stock.
+            If Not e.qttSto = Decimal.MaxValue Then
                 r(colDef.Stock) = e.qttSto
                 r(colDef.isPicking) = e.isPicking
                 If e.isPicking Then
