@@ -98,9 +98,9 @@ Public Class frmSelectEtagere
         Dim cnt As Integer
         Dim r As Row
         For Each e As EtagereES In LstEtageresArticle
-            ' The checkbox starts checked and its panel is hidden for Entree, so there shelves
-            ' with zero or negative stock are never listed.
-            If chkOnlyQttPos.Checked AndAlso e.qttSto <= 0 Then
+            ' The checkbox's panel is hidden for Entree, where empty shelves stay listed: they are
+            ' proposed for entries and the grid row may show them.
+            If _typeMvt <> MvtType.Entree AndAlso chkOnlyQttPos.Checked AndAlso e.qttSto <= 0 Then
                 Continue For
             End If
             r = fgResult.Rows.Add()

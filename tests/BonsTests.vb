@@ -85,10 +85,10 @@ Public Class BonsTests
 
     <Fact>
     Public Sub EntreeDUnBonRepartieEtLieeAuMouvement()
-        Dim a011 = Etagere("A011", True)
-        Etagere("A012", False) : Etagere("A013", False)
+        Dim a011 = Etagere("A011", True), a013 = Etagere("A013", False)
+        Etagere("A012", False)
         Articles(1001)
-        Stock(a011, 1001, 2)
+        Stock(a011, 1001, 2) : Stock(a013, 1001, 0)
         Bon(0, 1001, 10)
         Dim mgr As New cEntrepotStockMgr()
         mgr.PrepareEntrepotUpdateFromBL(1)
@@ -101,7 +101,7 @@ Public Class BonsTests
                     Assert.IsType(Of frmEntreeStock)(f)
                     Assert.Equal("1001 10", Cellules(g, 3, 0, 3))
                     Click("Remplir les étagères")(f)
-                    Assert.Equal("A011 2 10 0", Cellules(g, 3, 5, 6, 7, 4))
+                    Assert.Equal("A011 2 10 A013 0 0", Cellules(g, 3, 5, 6, 7, 9, 10, 4))
                     Saisir(g, 3, 7, "6")
                     ' Nouvelle étagère choisie dans le combo de la colonne
                     Assert.True(g.StartEditing(3, 13))
@@ -112,16 +112,14 @@ Public Class BonsTests
                     Assert.Equal("2", Cellules(g, 3, 4))
                     DoubleClic(g, 3, 2)
                     ' Après le zoom : plus rien à répartir, la nouvelle étagère toujours affichée
-                    Assert.Equal("6 A012 2 0", Cellules(g, 3, 7, 13, 15, 4))
+                    Assert.Equal("6 2 A012 2 0", Cellules(g, 3, 7, 11, 13, 15, 4))
                     CType(Champ(f, "chkPrint"), CheckBox).Checked = True
                     Click("OK")(f)
                 End Sub,
                 Sub(z)
-                    Assert.IsType(Of frmSelectEtagere)(z)
-                    Dim cb = CType(Champ(z, "cbEtageres"), ComboBox)
-                    cb.SelectedIndex = cb.FindStringExact("A013")
-                    Click("Ajouter")(z)
-                    Saisir(Grille(z), 4, 2, "2")
+                    ' A011, A013 (vide) et la nouvelle A012
+                    Assert.Equal("A013 0", Cellules(Grille(z), 3, 0, 1))
+                    Saisir(Grille(z), 3, 2, "2")
                     Click("OK")(z)
                 End Sub)
         Dim idMvt = CInt(Sql("SELECT idMouvementEntrepot FROM LivraisonRetour WHERE id = 1"))
