@@ -20,7 +20,7 @@ Namespace Syvoza.slBaseGrid
     ''' impression par cp.
     ''' </summary>
     Public Class frmBaseGrid
-        Inherits Form
+        Inherits Syvoza.slBase.frmBaseDlg
 
         Protected Friend WithEvents szDialog As C1.Win.C1Sizer.C1Sizer
         Protected Friend WithEvents gbResult As GroupBox
@@ -97,10 +97,11 @@ Namespace Syvoza.slBaseGrid
 
             Controls.Add(szDialog)
             Controls.Add(C1StatusBar1)
+            FormBorderStyle = FormBorderStyle.Sizable
+            MaximizeBox = True
+            MinimizeBox = True
             ClientSize = New Size(630, 371)
             KeyPreview = True
-            StartPosition = FormStartPosition.CenterParent
-            ShowInTaskbar = False
             ResumeLayout(False)
             PerformLayout()
 
