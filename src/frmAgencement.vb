@@ -379,8 +379,11 @@ Public Class frmAgencement
             For Each it As ToolStripItem In ctxMenu.Items
                 it.Enabled = True
             Next
-            ' Row lines keep every item enabled. Shelf lines lose only "add shelf".
+            ' Row lines keep every item enabled. Shelf lines lose only "add shelf", and so do aisle
+            ' lines, which have no row to put it in.
             Select Case GetLineType(_rowMenu)
+                Case ElemType.Allee
+                    mnuEtagereAdd.Enabled = False
                 Case ElemType.Rangee
                 Case ElemType.Etagere
                     mnuEtagereAdd.Enabled = False

@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports Xunit
 Imports C1.Win.C1FlexGrid
 Imports extEntrepot
@@ -30,11 +29,14 @@ Public Class AgencementTests
         Return CType(Champ(f, "fgResult"), C1FlexGrid)
     End Function
 
-    ''' <summary>Choisit un article du menu contextuel ouvert sur la ligne (celle que HandleContextMenu retient).</summary>
-    Private Shared Sub Menu(f As Form, ligne As Integer, gestionnaire As String)
-        GetType(frmAgencement).GetField("_rowMenu", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, ligne)
-        Appeler(f, gestionnaire, Nothing, EventArgs.Empty)
-    End Sub
+    ''' <summary>Clic droit sur la ligne : le menu contextuel de la grille s'ouvre (HandleContextMenu).</summary>
+    Private Shared Function Menu(f As Form, ligne As Integer) As ToolStripItemCollection
+        Dim g = Grille(f)
+        Dim rc = CType(Appeler(g, "CellRect", ligne, 0), Rectangle)
+        Appeler(g, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, rc.X + 2, rc.Y + 2, 0))
+        g.ContextMenuStrip.Show(g, rc.Location)
+        Return g.ContextMenuStrip.Items
+    End Function
 
     ''' <summary>Étape : tape le code dans FrmAddElement puis clique OK.</summary>
     Private Shared Function Code(texte As String) As Action(Of Form)
@@ -124,19 +126,23 @@ Public Class AgencementTests
 
     <Fact>
     Public Sub AjouteAlleeRangeeEtagereParLeMenu()
-        Dim refus As String = Nothing, codes As New List(Of String)
+        Dim refus As String = Nothing, codes As New List(Of String), etagereSurAllee As Boolean = True
         Using f As New frmAgencement()
             Modal.Run(Function() f.ShowDialog(),
-                      Sub(x) Menu(x, 1, "mnu_AlleeAdd_Click"),
+                      Sub(x) Menu(x, 1)("mnu_AlleeAdd").PerformClick(),
                       Code("A"),   ' existe déjà : refusé, le dialogue reste ouvert
                       Sub(m)
                           refus = Texte(m)
                           Click("OK")(m)
                       End Sub,
                       Code("B"),
-                      Sub(x) Menu(x, Grille(x).FindRow("B", 1, Col.Allee, False), "mnu_RangeeAdd_Click"),
+                      Sub(x)
+                          Dim m = Menu(x, Grille(x).FindRow("B", 1, Col.Allee, False))
+                          etagereSurAllee = m("mnuEtagereAdd").Enabled   ' pas de rangée où la mettre
+                          m("mnu_RangeeAdd").PerformClick()
+                      End Sub,
                       Code("02"),
-                      Sub(x) Menu(x, Grille(x).FindRow("02", 1, Col.Rangee, False), "mnuEtagereAdd_Click"),
+                      Sub(x) Menu(x, Grille(x).FindRow("02", 1, Col.Rangee, False))("mnuEtagereAdd").PerformClick(),
                       Sub(d)
                           Find(Of TextBox)(d, Function(t) t.Name = "tbEAN").Text = "3700000000023"
                           Find(Of CheckBox)(d).Checked = True
@@ -149,6 +155,7 @@ Public Class AgencementTests
                       End Sub)
         End Using
         Assert.Equal("Ce code existe déjà", refus)
+        Assert.False(etagereSurAllee)
         Assert.Equal({"A", "01", "A011", "A012", "B", "02", "B023"}, codes)
         Assert.Equal(True, Sql("SELECT Picking FROM EtagereEntrepot WHERE Code = 'B023' AND EAN = '3700000000023'"))
     End Sub
@@ -158,7 +165,7 @@ Public Class AgencementTests
         Dim refus As String = Nothing
         Using f As New frmAgencement()
             Modal.Run(Function() f.ShowDialog(),
-                      Sub(x) Menu(x, 1, "mnuEdit_Click"),
+                      Sub(x) Menu(x, 1)("mnuEdit").PerformClick(),
                       Sub(i) Repondre("C")(i),
                       Sub(x) Appeler(x, "ZoomGrid", Grille(x).Rows(3)),   ' double-clic sur l'étagère C011
                       Sub(i) Repondre("2")(i),                            ' C012 existe : refusé
@@ -180,8 +187,8 @@ Public Class AgencementTests
         Using f As New frmAgencement()
             Modal.Run(Function() f.ShowDialog(),
                       Sub(x)
-                          Menu(x, Grille(x).FindRow("A012", 1, Col.Code, False), "mnuDelete_Click")
-                          Menu(x, 1, "mnuDelete_Click")
+                          Menu(x, Grille(x).FindRow("A012", 1, Col.Code, False))("mnuDelete").PerformClick()
+                          Menu(x, 1)("mnuDelete").PerformClick()
                       End Sub,
                       Sub(m)
                           refus = Texte(m)
