@@ -248,7 +248,7 @@ Public Class cEntrepotTools
     ''' Ajoute qtt au stock de l'article sur l'étagère, en créant la ligne de rangement si elle
     ''' n'existe pas (y compris parmi celles déjà créées dans ce contexte).
     ''' </summary>
-    Private Shared Sub AjouteStock(ByVal dc As dcEntrepotDataContext, ByVal idEtag As Integer, ByVal idArt As Long, ByVal qtt As Decimal)
+    Friend Shared Sub AjouteStock(ByVal dc As dcEntrepotDataContext, ByVal idEtag As Integer, ByVal idArt As Long, ByVal qtt As Decimal)
         Dim rg As RangementEntrepot = dc.RangementEntrepots.FirstOrDefault(Function(f) f.idEtag = idEtag And f.idArt = idArt)
         If rg Is Nothing Then
             rg = dc.GetChangeSet.Inserts.OfType(Of RangementEntrepot).FirstOrDefault(Function(f) f.idEtag = idEtag And f.idArt = idArt)

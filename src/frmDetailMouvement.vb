@@ -223,18 +223,11 @@ Public Class frmDetailMouvement
                     Dim idSto As Integer = CInt(fgResult(r, colDef.idStockage))
                     Dim stockPart As Integer = CInt(IIf(.TypeMouvement = 1, -1, 1))
 
-                    ' First throws if the shelf has no stock row for this article. No row is
-                    ' created here.
-                    With dc.RangementEntrepots.First(Function(f) f.idEtag = idEtag And f.idArt = idArt)
-                        .qtt += stockPart * (newQtt - oldValue)
-                    End With
+                    ' La ligne de stock est créée si l'article n'est pas encore sur l'étagère.
+                    cEntrepotTools.AjouteStock(dc, idEtag, idArt, stockPart * (newQtt - oldValue))
 
                     ' idSto 0 means the line has no storage shelf, so only one stock row changes.
-                    If idSto <> 0 Then
-                        With dc.RangementEntrepots.First(Function(f) f.idEtag = idSto And f.idArt = idArt)
-                            .qtt -= stockPart * (newQtt - oldValue)
-                        End With
-                    End If
+                    If idSto <> 0 Then cEntrepotTools.AjouteStock(dc, idSto, idArt, -stockPart * (newQtt - oldValue))
                 End If
 
                 dc.SubmitChanges()

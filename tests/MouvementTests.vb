@@ -233,13 +233,15 @@ Public Class MouvementTests
                           Click("Rechercher")(x)
                       End Sub,
                       DoubleClic(1, frmMouvement.colDef.nom),
-                      Saisir(2, "6"), DoubleClic(2, colDet.codeEtag), Etagere("A11"),
+                      Saisir(2, "6"), Click("Ajouter une étagère"), Etagere("A11"), Saisir(4, "2"),
+                      DoubleClic(2, colDet.codeEtag), Etagere("A13"),
                       Sub(d) d.Close(), Sub(x) x.Close())
         End Using
         Assert.Equal("", apresTerminer)
         Dim lignes = String.Join(" ", {"idEtagere", "qtt"}.Select(Function(c) Sql($"SELECT group_concat({c}) FROM MouvementEntrepotItem WHERE idMouvement = @p0", id)))
-        Assert.Equal("1,3 6,0", lignes.Replace(".0", ""))
-        Assert.Equal({6D, 0D, 0D}, {Stock(1, 1001), Stock(2, 1001), Stock(3, 1001)})
+        Assert.Equal("3,3,1 6,0,2", lignes.Replace(".0", ""))
+        ' Terminé : A12 8, A13 0 ; puis A12 8 -> 6, A11 créée à 2, les 6 de A12 passent sur A13.
+        Assert.Equal({2D, 0D, 6D}, {Stock(1, 1001), Stock(2, 1001), Stock(3, 1001)})
     End Sub
 
     <Fact>
