@@ -117,11 +117,15 @@ Public Class BonsTests
                     Click("OK")(f)
                 End Sub,
                 Sub(z)
-                    ' A011, A013 (vide) et la nouvelle A012
+                    ' A011, A013 (vide) et la nouvelle A012 ; 6 + 5 + 2 dépasse les 10 du bon
                     Assert.Equal("A013 0", Cellules(Grille(z), 3, 0, 1))
+                    Saisir(Grille(z), 3, 2, "5")
+                    Click("OK")(z)
+                    Assert.True(z.Visible)
                     Saisir(Grille(z), 3, 2, "2")
                     Click("OK")(z)
-                End Sub)
+                End Sub,
+                Click("OK"))
         Dim idMvt = CInt(Sql("SELECT idMouvementEntrepot FROM LivraisonRetour WHERE id = 1"))
         Assert.Equal(CInt(Sql("SELECT MAX(Id) FROM MouvementEntrepot")), idMvt)
         Assert.Equal("1001 A011 6|1001 A012 2|1001 A013 2", Lignes(idMvt))
@@ -170,9 +174,13 @@ Public Class BonsTests
                     Assert.Equal("5", Cellules(g, 3, 11))
                     Assert.Contains("quantité restante sur l'étagère", CType(Champ(f, "lblError"), Label).Text)
                     Saisir(g, 3, 11, "6")
+                    ' 2 non réparties : la question refusée garde la fiche ouverte
+                    Click("OK")(f)
+                    Assert.True(f.Visible)
                     Saisir(g, 3, 7, "2")
                     Click("OK")(f)
-                End Sub)
+                End Sub,
+                Click("Non"))
         Dim idMvt = CInt(Sql("SELECT idMouvementEntrepot FROM LivraisonRetour WHERE id = 1"))
         Assert.Equal("1001 B011 6|1001 B012 2", Lignes(idMvt))
         Assert.Equal(CLng(MvtType.Sortie), CLng(Sql("SELECT TypeMouvement FROM MouvementEntrepot WHERE Id = @p0", idMvt)))
