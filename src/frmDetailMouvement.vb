@@ -384,8 +384,8 @@ Public Class frmDetailMouvement
         table.Cells(0, 0).Text = lblDesc.Text
         table.Cells(1, 0).Text = "Créé le " & lblDateCrea.Text
 
-        ' lblTTermine is visible only for finished movements.
-        If lblTTermine.Visible Then
+        ' Le mouvement, pas lblTTermine : une impression silencieuse ne montre pas la fiche.
+        If mvt.Termine Then
             table.Cells(1, 0).Text &= "     - Terminé le " & lblDateTermine.Text
         End If
 

@@ -257,16 +257,17 @@ Public Class MouvementTests
                           d.Close()
                       End Sub)
         End Using
-        ' Comme l'option Imprimer des dialogues d'entrée et de sortie.
-        Using f As New frmDetailMouvement() With {.PrintMode = AutoPrintMode.print}
-            Modal.Run(Function() f.ShowDialog(a))
+        ' Comme l'option Imprimer du réassort, validé automatiquement : la fiche n'est pas montrée.
+        Dim r = Mvt("Réassort", MvtType.Interne, True, {1001L, 3, 1, 4D})
+        Using f As New frmDetailMouvement() With {.PrintMode = AutoPrintMode.silent}
+            f.ShowDialog(r)
             simple = Imprime(f)
         End Using
         For Each attendu In {"Arrivage lundi", "Créé le ", "Liste des mouvements associés", $"{a}{vbTab}Bon 1", $"{b}{vbTab}Bon 2", "Vis inox", "Ecrou"}
             Assert.Contains(attendu, groupe)
         Next
-        Assert.Contains("Bon 1", simple)
-        Assert.Contains($"A11{vbTab}1001{vbTab}3000000010010{vbTab}Vis inox{vbTab}2", simple)
+        Assert.Contains("Terminé le ", simple)
+        Assert.Contains($"A11{vbTab}A13{vbTab}1001{vbTab}3000000010010{vbTab}Vis inox{vbTab}4", simple)
         Assert.DoesNotContain("Liste des mouvements associés", simple)
     End Sub
 
