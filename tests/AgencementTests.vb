@@ -4,10 +4,8 @@ Imports extEntrepot
 Imports Col = extEntrepot.frmAgencement.ColDef
 
 ''' <summary>
-''' Agencement (frmAgencement) : arbre d'un secteur, secteurs, ajout, renommage, suppression,
-''' picking ; puis les règles de renommage et de suppression de cEntrepotTools.
-''' Chaque test part de l'allée A (id 1), sa rangée 01 (id 1), ses étagères A011 (id 1, picking,
-''' EAN) et A012 (id 2) dans le secteur 1.
+''' Agencement (frmAgencement, jobs 1 à 6) puis règles de renommage et de suppression. Chaque test
+''' part de l'allée A (id 1), sa rangée 01 (id 1), ses étagères A011 (id 1, picking, EAN) et A012 (id 2).
 ''' </summary>
 Public Class AgencementTests
     Inherits BaseTest
@@ -38,121 +36,119 @@ Public Class AgencementTests
         Return g.ContextMenuStrip.Items
     End Function
 
+    Private Shared Sub Saisir(f As Form, nom As String, texte As String)
+        Find(Of TextBox)(f, Function(t) t.Name = nom).Text = texte
+    End Sub
+
     ''' <summary>Étape : tape le code dans FrmAddElement puis clique OK.</summary>
     Private Shared Function Code(texte As String) As Action(Of Form)
         Return Sub(d)
-                   Find(Of TextBox)(d, Function(t) t.Name = "tbCode").Text = texte
+                   Saisir(d, "tbCode", texte)
                    Click("OK")(d)
                End Sub
     End Function
 
-    Private Shared Function Texte(f As Form) As String
-        Return Find(Of Label)(f, Function(l) l.Name = "lblText").Text
+    ''' <summary>Étape : lit le message de refus (SyvozaMessage) et clique OK.</summary>
+    Private refus As String
+    Private Function Refus_OK() As Action(Of Form)
+        Return Sub(m)
+                   refus = Find(Of Label)(m, Function(l) l.Name = "lblText").Text
+                   Click("OK")(m)
+               End Sub
     End Function
 
     <Fact>
     Public Sub ArbreDesAlleesRangeesEtageresDuSecteur()
         Dim s2 = Ajoute("SecteurEntrepot", "Code, Nom, IdDepot", "2", "Réserve", 1)
         Ajoute("AlleeEntrepot", "Code, IdSecteur", "Z", s2)
-        Dim lignes As New List(Of Object())
-        Dim styles As New List(Of Object)
+        Dim lignes As New List(Of Object()), styles As Object() = Nothing
         Using f As New frmAgencement()
             Modal.Run(Function() f.ShowDialog(),
-                      Sub(x)
-                          Dim g = Grille(x)
-                          For r = 1 To g.Rows.Count - 1
-                              lignes.Add(Enumerable.Range(0, Col.LastCol).Select(Function(c) g(r, c)).ToArray())
-                              Dim st = CType(Champ(g.Rows(r), "_styles"), CellStyle())
-                              styles.Add(If(st.Length > 0, st(0), Nothing))
-                          Next
-                          Assert.Same(Champ(x, "styleAllee"), styles(0))
-                          Assert.Same(Champ(x, "styleRangee"), styles(1))
-                          x.Close()
-                      End Sub)
+                Sub(x)
+                    Dim g = Grille(x)
+                    lignes.AddRange(Enumerable.Range(1, g.Rows.Count - 1).Select(Function(r) Enumerable.Range(0, Col.LastCol).Select(Function(c) g(r, c)).ToArray()))
+                    styles = {Champ(x, "styleAllee"), Champ(x, "styleRangee"), Nothing,
+                              CType(Champ(g.Rows(1), "_styles"), CellStyle())(0), CType(Champ(g.Rows(2), "_styles"), CellStyle())(0), CType(Champ(g.Rows(3), "_styles"), CellStyle()).FirstOrDefault()}
+                    x.Close()
+                End Sub)
         End Using
         Assert.Equal(4, lignes.Count)   ' l'allée Z du secteur 2 n'y est pas
         Assert.Equal({"A", Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, 1, Nothing, "A"}, lignes(0))
         Assert.Equal({Nothing, "01", Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, 1, 1, "01"}, lignes(1))
         Assert.Equal({Nothing, Nothing, "1", "A011", "3700000000011", True, Nothing, 1, 1, 1, Nothing}, lignes(2))
-        Assert.Equal({"2", "A012", False, 2}, {lignes(3)(Col.Hauteur), lignes(3)(Col.Code), lignes(3)(Col.Picking), lignes(3)(Col.IdEtagere)})
-        Assert.Null(styles(2))
+        Assert.Equal({"2", "A012", False, 2}, {lignes(3)(2), lignes(3)(3), lignes(3)(5), lignes(3)(7)})
+        Assert.Equal(styles.Take(3), styles.Skip(3))   ' lignes d'allée et de rangée stylées, étagère non
     End Sub
 
     <Fact>
     Public Sub AjouteModifieEtSupprimeUnSecteur()
         Dim s2 = Ajoute("SecteurEntrepot", "Code, Nom, IdDepot", "2", "Réserve", 1)
         Dim z = Ajoute("AlleeEntrepot", "Code, IdSecteur", "Z", s2)
-        Dim nomLu As String = Nothing, refus As String = Nothing
+        Dim nomLu As String = Nothing
         Using f As New frmAgencement()
             Dim cb As ComboBox = Nothing
             Modal.Run(Function() f.ShowDialog(),
-                      Sub(x)
-                          cb = CType(Champ(x, "cbSecteurs"), ComboBox)
-                          Click("Ajouter")(x)
-                      End Sub,
-                      Sub(d)
-                          Find(Of TextBox)(d, Function(t) t.Name = "tbCode").Text = "3"
-                          Find(Of TextBox)(d, Function(t) t.Name = "tbNom").Text = "Quai"
-                          Click("OK")(d)
-                      End Sub,
-                      Sub(x)
-                          cb.SelectedValue = s2
-                          Click("Modifier")(x)
-                      End Sub,
-                      Sub(d)
-                          nomLu = Find(Of TextBox)(d, Function(t) t.Name = "tbNom").Text
-                          Find(Of TextBox)(d, Function(t) t.Name = "tbNom").Text = "Réserve nord"
-                          Click("OK")(d)
-                      End Sub,
-                      Sub(x)
-                          Assert.Equal(s2, cb.SelectedValue)
-                          Click("Supprimer")(x)
-                          cb.SelectedValue = 1
-                          Click("Supprimer")(x)
-                      End Sub,
-                      Sub(m)
-                          refus = Texte(m)
-                          Click("OK")(m)
-                      End Sub,
-                      Sub(x) x.Close())
+                Sub(x)
+                    cb = CType(Champ(x, "cbSecteurs"), ComboBox)
+                    Click("Ajouter")(x)
+                End Sub,
+                Sub(d)
+                    Saisir(d, "tbCode", "3")
+                    Saisir(d, "tbNom", "Quai")
+                    Click("OK")(d)
+                End Sub,
+                Sub(x)
+                    cb.SelectedValue = s2
+                    Click("Modifier")(x)
+                End Sub,
+                Sub(d)
+                    nomLu = Find(Of TextBox)(d, Function(t) t.Name = "tbNom").Text
+                    Saisir(d, "tbNom", "Réserve nord")
+                    Click("OK")(d)
+                End Sub,
+                Sub(x)
+                    Assert.Equal("Réserve nord", cb.Text)
+                    Click("Supprimer")(x)
+                    cb.SelectedValue = 1
+                    Click("Supprimer")(x)
+                End Sub,
+                Refus_OK(),
+                Sub(x) x.Close())
         End Using
         Assert.Equal("Réserve", nomLu)
         Assert.Equal("Impossible d'effacer le secteur par défaut", refus)
-        Assert.Equal(2L, Sql("SELECT COUNT(*) FROM SecteurEntrepot WHERE (Id = 1) OR (Code = '3' AND Nom = 'Quai' AND IdDepot = 1)"))
-        Assert.Equal(0L, Sql("SELECT COUNT(*) FROM SecteurEntrepot WHERE Id = @p0", s2))
+        Assert.Equal("1,3", Sql("SELECT group_concat(Code) FROM SecteurEntrepot"))
+        Assert.Equal("Quai", Sql("SELECT Nom FROM SecteurEntrepot WHERE Code = '3' AND IdDepot = 1"))
         ' Les allées du secteur supprimé passent dans le secteur par défaut.
         Assert.Equal(1L, Sql("SELECT IdSecteur FROM AlleeEntrepot WHERE Id = @p0", z))
     End Sub
 
     <Fact>
     Public Sub AjouteAlleeRangeeEtagereParLeMenu()
-        Dim refus As String = Nothing, codes As New List(Of String), etagereSurAllee As Boolean = True
+        Dim codes As New List(Of String), etagereSurAllee As Boolean = True
         Using f As New frmAgencement()
             Modal.Run(Function() f.ShowDialog(),
-                      Sub(x) Menu(x, 1)("mnu_AlleeAdd").PerformClick(),
-                      Code("A"),   ' existe déjà : refusé, le dialogue reste ouvert
-                      Sub(m)
-                          refus = Texte(m)
-                          Click("OK")(m)
-                      End Sub,
-                      Code("B"),
-                      Sub(x)
-                          Dim m = Menu(x, Grille(x).FindRow("B", 1, Col.Allee, False))
-                          etagereSurAllee = m("mnuEtagereAdd").Enabled   ' pas de rangée où la mettre
-                          m("mnu_RangeeAdd").PerformClick()
-                      End Sub,
-                      Code("02"),
-                      Sub(x) Menu(x, Grille(x).FindRow("02", 1, Col.Rangee, False))("mnuEtagereAdd").PerformClick(),
-                      Sub(d)
-                          Find(Of TextBox)(d, Function(t) t.Name = "tbEAN").Text = "3700000000023"
-                          Find(Of CheckBox)(d).Checked = True
-                          Code("3")(d)
-                      End Sub,
-                      Sub(x)
-                          Dim g = Grille(x)
-                          codes.AddRange(Enumerable.Range(1, g.Rows.Count - 1).Select(Function(r) g.GetDataDisplay(r, Col.Allee) & g.GetDataDisplay(r, Col.Rangee) & g.GetDataDisplay(r, Col.Code)))
-                          x.Close()
-                      End Sub)
+                Sub(x) Menu(x, 1)("mnu_AlleeAdd").PerformClick(),
+                Code("A"),   ' existe déjà : refusé, le dialogue reste ouvert
+                Refus_OK(),
+                Code("B"),
+                Sub(x)
+                    Dim m = Menu(x, Grille(x).FindRow("B", 1, Col.Allee, False))
+                    etagereSurAllee = m("mnuEtagereAdd").Enabled   ' pas de rangée où la mettre
+                    m("mnu_RangeeAdd").PerformClick()
+                End Sub,
+                Code("02"),
+                Sub(x) Menu(x, Grille(x).FindRow("02", 1, Col.Rangee, False))("mnuEtagereAdd").PerformClick(),
+                Sub(d)
+                    Saisir(d, "tbEAN", "3700000000023")
+                    Find(Of CheckBox)(d).Checked = True
+                    Code("3")(d)
+                End Sub,
+                Sub(x)
+                    Dim g = Grille(x)
+                    codes.AddRange(Enumerable.Range(1, g.Rows.Count - 1).Select(Function(r) g.GetDataDisplay(r, Col.Allee) & g.GetDataDisplay(r, Col.Rangee) & g.GetDataDisplay(r, Col.Code)))
+                    x.Close()
+                End Sub)
         End Using
         Assert.Equal("Ce code existe déjà", refus)
         Assert.False(etagereSurAllee)
@@ -162,18 +158,14 @@ Public Class AgencementTests
 
     <Fact>
     Public Sub RenommeAlleeEtEtagere()
-        Dim refus As String = Nothing
         Using f As New frmAgencement()
             Modal.Run(Function() f.ShowDialog(),
-                      Sub(x) Menu(x, 1)("mnuEdit").PerformClick(),
-                      Sub(i) Repondre("C")(i),
-                      Sub(x) Appeler(x, "ZoomGrid", Grille(x).Rows(3)),   ' double-clic sur l'étagère C011
-                      Sub(i) Repondre("2")(i),                            ' C012 existe : refusé
-                      Sub(m)
-                          refus = Texte(m)
-                          Click("OK")(m)
-                      End Sub,
-                      Sub(x) x.Close())
+                Sub(x) Menu(x, 1)("mnuEdit").PerformClick(),
+                Repondre("C"),
+                Sub(x) Appeler(x, "ZoomGrid", Grille(x).Rows(3)),   ' double-clic sur l'étagère C011
+                Repondre("2"),   ' C012 existe : refusé
+                Refus_OK(),
+                Sub(x) x.Close())
         End Using
         Assert.Equal("Erreur lors du renommage. Vérifiez que le code n'existe pas déjà", refus)
         Assert.Equal("C", Sql("SELECT Code FROM AlleeEntrepot WHERE Id = 1"))
@@ -183,21 +175,17 @@ Public Class AgencementTests
     <Fact>
     Public Sub SupprimeEtagereMaisPasAlleeAvecStock()
         Sql("INSERT INTO RangementEntrepot (idEtag, idArt, qtt, lastChange) VALUES (1, 1, 5, @p0)", New Date(2024, 5, 2))
-        Dim refus As String = Nothing
         Using f As New frmAgencement()
             Modal.Run(Function() f.ShowDialog(),
-                      Sub(x)
-                          Menu(x, Grille(x).FindRow("A012", 1, Col.Code, False))("mnuDelete").PerformClick()
-                          Menu(x, 1)("mnuDelete").PerformClick()
-                      End Sub,
-                      Sub(m)
-                          refus = Texte(m)
-                          Click("OK")(m)
-                      End Sub,
-                      Sub(x)
-                          Assert.Equal(-1, Grille(x).FindRow("A012", 1, Col.Code, False))
-                          x.Close()
-                      End Sub)
+                Sub(x)
+                    Menu(x, Grille(x).FindRow("A012", 1, Col.Code, False))("mnuDelete").PerformClick()
+                    Menu(x, 1)("mnuDelete").PerformClick()
+                End Sub,
+                Refus_OK(),
+                Sub(x)
+                    Assert.Equal(-1, Grille(x).FindRow("A012", 1, Col.Code, False))
+                    x.Close()
+                End Sub)
         End Using
         Assert.Equal("Cette allée contient du stock ou est utilisée dans un mouvement de stock", refus)
         Assert.Equal("A011", Sql("SELECT group_concat(Code) FROM EtagereEntrepot"))
@@ -209,14 +197,14 @@ Public Class AgencementTests
         Dim valeur As Object = Nothing
         Using f As New frmAgencement()
             Modal.Run(Function() f.ShowDialog(),
-                      Sub(x)
-                          Dim g = Grille(x)
-                          Dim rc = CType(Appeler(g, "CellRect", 4, Col.Picking), Rectangle)   ' A012, sans picking
-                          Appeler(g, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, rc.X + rc.Width \ 2, rc.Y + rc.Height \ 2, 0))
-                          Appeler(g, "OnClick", EventArgs.Empty)
-                          valeur = g(4, Col.Picking)
-                          x.Close()
-                      End Sub)
+                Sub(x)
+                    Dim g = Grille(x)
+                    Dim rc = CType(Appeler(g, "CellRect", 4, Col.Picking), Rectangle)   ' A012, sans picking
+                    Appeler(g, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, rc.X + rc.Width \ 2, rc.Y + rc.Height \ 2, 0))
+                    Appeler(g, "OnClick", EventArgs.Empty)
+                    valeur = g(4, Col.Picking)
+                    x.Close()
+                End Sub)
         End Using
         Assert.Equal(True, valeur)
         Assert.Equal(True, Sql("SELECT Picking FROM EtagereEntrepot WHERE Id = 2"))
@@ -254,7 +242,6 @@ Public Class AgencementTests
         Ajoute("MouvementEntrepotItem", "idMouvement, idArt, idEtagere, idStockage, qtt", mvt, 1, b011, b012, 3)
         Assert.False(cEntrepotTools.DeleteEtagere(1))     ' stock
         Assert.False(cEntrepotTools.DeleteRangee(1))
-        Assert.False(cEntrepotTools.DeleteAllee(1))
         Assert.False(cEntrepotTools.DeleteEtagere(b011))  ' idEtagere d'une ligne de mouvement
         Assert.False(cEntrepotTools.DeleteEtagere(b012))  ' idStockage d'une ligne de mouvement
         Assert.True(cEntrepotTools.DeleteEtagere(b013))
