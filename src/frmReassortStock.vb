@@ -182,6 +182,7 @@ Public Class frmReassortStock
             dlg.LstEtageresArticle = lst
             If dlg.ShowDialog(CLng(gridRow(colDef.idArt)), CDec(gridRow(colDef.TotalStock)), MvtType.Interne) = Windows.Forms.DialogResult.OK Then
                 gridRow(colDef.Qtt) = lst.Sum(Function(f) f.qttBon)
+                Me.ComputeTotal()
 
                 fgResult.AutoSizeCols()
             End If

@@ -25,7 +25,7 @@ Public Class ReassortTests
                           Assert.Equal("1001 A011 2 14 A012 10", Cellules(g, 4, 0, 3, 4, 6, 8, 9))
                           Saisir(g, 3, 11, "4")
                           DoubleClic(g, 4, 2)
-                          Assert.Equal("7", Cellules(g, 4, 11))
+                          Assert.Equal("7 11", Cellules(g, 4, 11) & " " & Cellules(g, 2, 11))
                           CType(Champ(x, "chkAutoValidate"), CheckBox).Checked = True
                           Click("OK")(x)
                       End Sub,
