@@ -23,7 +23,7 @@ Public Class MouvementTests
 
 #Region "Données et étapes"
 
-    ''' <summary>Crée un mouvement ; lignes : idArt, idEtagere, idStockage (0 = aucune), qtt, ... Rend son id.</summary>
+    ' Crée un mouvement ; lignes : idArt, idEtagere, idStockage (0 = aucune), qtt, ... Rend son id.
     Private Function Mvt(nom As String, type As MvtType, termine As Boolean, lignes As Object(), Optional creation As Date = Nothing, Optional groupe As Boolean = False) As Integer
         If creation = Nothing Then creation = Now
         Sql("INSERT INTO MouvementEntrepot (Nom, TypeMouvement, DateCreation, Termine, DateTermine, IsGroupement, IdMouvementParent) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, 0)",
@@ -49,13 +49,13 @@ Public Class MouvementTests
         Return CType(Champ(f, "fgResult"), C1FlexGrid)
     End Function
 
-    ''' <summary>Noms des mouvements listés par frmMouvement.</summary>
+    ' Noms des mouvements listés par frmMouvement.
     Private Shared Function Noms(f As Form) As String
         Dim g = Grille(f)
         Return String.Join(",", Enumerable.Range(1, g.Rows.Count - 1).Select(Function(r) g(r, frmMouvement.colDef.nom)))
     End Function
 
-    ''' <summary>Étape : coche ou décoche (barre d'espace) les lignes de ces mouvements.</summary>
+    ' Étape : coche ou décoche (barre d'espace) les lignes de ces mouvements.
     Private Shared Function Cocher(ParamArray noms As String()) As Action(Of Form)
         Return Sub(f)
                    Dim g = Grille(f)
@@ -66,12 +66,29 @@ Public Class MouvementTests
                End Sub
     End Function
 
-    ''' <summary>Étape : double-clic sur une cellule (zoom de la liste, changement d'étagère du détail).</summary>
+    ' Étape : coche « Inclure les mouvements terminés » et recherche.
+    Private Shared ReadOnly AvecTermines As Action(Of Form) =
+        Sub(f)
+            CType(Champ(f, "chkIncludeClosed"), CheckBox).Checked = True
+            Click("Rechercher")(f)
+        End Sub
+
+    ' Texte du dernier refus de fusion (étape LireRefus).
+    Private refus As String = ""
+
+    Private Function LireRefus() As Action(Of Form)
+        Return Sub(m)
+                   refus = Find(Of Label)(m, Function(l) l.Name = "lblText").Text
+                   Click("OK")(m)
+               End Sub
+    End Function
+
+    ' Étape : double-clic sur une cellule (zoom de la liste, changement d'étagère du détail).
     Private Shared Function DoubleClic(r As Integer, c As Integer) As Action(Of Form)
         Return Sub(f) Appeler(f, "DoubleClickGrid", r, c)
     End Function
 
-    ''' <summary>Étape : saisie d'une quantité dans la grille du détail.</summary>
+    ' Étape : saisie d'une quantité dans la grille du détail.
     Private Shared Function Saisir(r As Integer, texte As String) As Action(Of Form)
         Return Sub(f)
                    Dim g = Grille(f)
@@ -81,7 +98,7 @@ Public Class MouvementTests
                End Sub
     End Function
 
-    ''' <summary>Étape : choisit l'étagère dans frmEnterEtagere.</summary>
+    ' Étape : choisit l'étagère dans frmEnterEtagere.
     Private Shared Function Etagere(code As String) As Action(Of Form)
         Return Sub(f)
                    Dim cb = Find(Of ComboBox)(f)
@@ -90,7 +107,7 @@ Public Class MouvementTests
                End Sub
     End Function
 
-    ''' <summary>Texte du document que la fiche vient d'imprimer (fichier lu puis effacé).</summary>
+    ' Texte du document que la fiche vient d'imprimer (fichier lu puis effacé).
     Private Shared Function Imprime(f As Form) As String
         Dim fichier = Champ(f, "C1StatusBar1").Text.Replace("Imprimé : ", "")
         Dim texte = File.ReadAllText(fichier)
@@ -111,8 +128,7 @@ Public Class MouvementTests
                       Click("Rechercher"),
                       Sub(x)
                           sans = Noms(x)
-                          CType(Champ(x, "chkIncludeClosed"), CheckBox).Checked = True
-                          Click("Rechercher")(x)
+                          AvecTermines(x)
                           avec = Noms(x)
                       End Sub,
                       DoubleClic(2, frmMouvement.colDef.nom),
@@ -149,13 +165,10 @@ Public Class MouvementTests
         Dim a = Mvt("Bon 12", MvtType.Entree, False, {1001L, 1, 0, 2D})
         Dim b = Mvt("Bon 15", MvtType.Entree, False, {1001L, 1, 0, 3D})
         Mvt("Retour", MvtType.Sortie, False, {1001L, 1, 0, 1D})
-        Dim refus = "", liste = ""
+        Dim liste = ""
         Using f As New frmMouvement()
             Modal.Run(Function() f.ShowDialog(), Click("Rechercher"), Cocher("Bon 12", "Retour"), Click("Fusionner"),
-                      Sub(m)
-                          refus = Find(Of Label)(m, Function(l) l.Name = "lblText").Text
-                          Click("OK")(m)
-                      End Sub,
+                      LireRefus(),
                       Cocher("Retour", "Bon 15"), Click("Fusionner"), Repondre("Arrivage lundi"),
                       Sub(x)
                           liste = Noms(x)
@@ -176,18 +189,11 @@ Public Class MouvementTests
     Public Sub FusionRefuseeTermineGroupeTopageOuMelange(type As MvtType, termine As Boolean, groupe As Boolean, motif As String)
         Mvt("Premier", MvtType.Entree, False, {1001L, 1, 0, 2D})
         Mvt("Second", type, termine, {1001L, 1, 0, 3D}, groupe:=groupe)
-        Dim refus = ""
         Using f As New frmMouvement()
             Modal.Run(Function() f.ShowDialog(),
-                      Sub(x)
-                          CType(Champ(x, "chkIncludeClosed"), CheckBox).Checked = True
-                          Click("Rechercher")(x)
-                      End Sub,
+                      AvecTermines,
                       Cocher("Premier", "Second"), Click("Fusionner"),
-                      Sub(m)
-                          refus = Find(Of Label)(m, Function(l) l.Name = "lblText").Text
-                          Click("OK")(m)
-                      End Sub,
+                      LireRefus(),
                       Sub(x) x.Close())
         End Using
         Assert.Contains(motif, refus)
@@ -229,8 +235,7 @@ Public Class MouvementTests
                       Click("Ajouter une étagère"), Etagere("A13"), Click("Marquer comme terminé"),
                       Sub(x)
                           apresTerminer = Noms(x)
-                          CType(Champ(x, "chkIncludeClosed"), CheckBox).Checked = True
-                          Click("Rechercher")(x)
+                          AvecTermines(x)
                       End Sub,
                       DoubleClic(1, frmMouvement.colDef.nom),
                       Saisir(2, "6"), Click("Ajouter une étagère"), Etagere("A11"), Saisir(4, "2"),
