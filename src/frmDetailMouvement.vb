@@ -241,7 +241,7 @@ Public Class frmDetailMouvement
 
     Protected Overrides Sub DoubleClickGrid(ByVal r As Integer, ByVal c As Integer)
         'Empêcher de modif la ligne de somme
-        If fgResult(r, c) Is Nothing OrElse Not EditMode Then Return
+        If fgResult(r, c) Is Nothing Then Return
 
         Dim idEtag As Integer
         Dim code As String
