@@ -172,6 +172,13 @@ Namespace Syvoza.slBaseGrid
             Return res
         End Function
 
+        Protected Overrides Sub OnLoad(ByVal e As EventArgs)
+            ' La barre d'état prend sa bande en bas avant que szDialog remplisse le reste, même
+            ' quand la fiche a mis szDialog derrière elle.
+            C1StatusBar1.SendToBack()
+            MyBase.OnLoad(e)
+        End Sub
+
         Protected Overrides Sub OnShown(ByVal e As EventArgs)
             MyBase.OnShown(e)
             If PrintMode = AutoPrintMode.print Then
