@@ -17,6 +17,7 @@ Public MustInherit Class BaseTest
     Protected ReadOnly Dossier As String = Path.Combine(Path.GetTempPath(), "extEntrepot-tests", Guid.NewGuid().ToString("N"))
 
     Protected Sub New()
+        With Threading.Thread.CurrentThread : .CurrentCulture = New Globalization.CultureInfo("fr-FR") : .CurrentUICulture = .CurrentCulture : End With
         Directory.CreateDirectory(Dossier)
         Syvoza.slConnect.defs.gDBConfigMgr.DatabaseFile = Path.Combine(Dossier, "entrepot.sdf")
         Dim moteur As New SqlCeEngine(Syvoza.slConnect.defs.gDBConfigMgr.cxString())

@@ -6,6 +6,9 @@ Imports Syvoza.slConnect
 Module Program
     <STAThread>
     Sub Main()
+        ' Programme français : dates jj/mm/aaaa, virgule décimale dans les saisies.
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("fr-FR")
+        Threading.Thread.CurrentThread.CurrentUICulture = Threading.Thread.CurrentThread.CurrentCulture
         Application.EnableVisualStyles()
         Dim fichier As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, defs.gDBConfigMgr.DatabaseFile)
         If Not File.Exists(fichier) Then CreerBase()
