@@ -60,7 +60,7 @@ Public Class FrmAddElement
                 Case ElemType.Etagere
                     Dim rangee As RangeeEntrepot = dc.RangeeEntrepots.First(Function(r) r.Id = _idParent)
                     Dim codeEtag As String = cEntrepotTools.CodeEtagere(rangee.AlleeEntrepot.Code, rangee.Code, code)
-                    existe = dc.EtagereEntrepots.Any(Function(x) x.Code = codeEtag AndAlso x.RangeeEntrepot.AlleeEntrepot.SecteurEntrepot.IdDepot = Syvoza.slCommun.defs.gIdDepot)
+                    existe = cEntrepotTools.CodesEtageresExistent(dc, New List(Of String) From {codeEtag}, New List(Of Integer))
                     If Not existe Then
                         dc.EtagereEntrepots.InsertOnSubmit(New EtagereEntrepot With {
                             .Code = codeEtag,

@@ -52,13 +52,18 @@ Public Class cEntrepotTools
     End Function
 
     ''' <summary>
+    ''' Vrai si l'un des codes est déjà celui d'une étagère du dépôt (hors les étagères ids).
+    ''' </summary>
+    Friend Shared Function CodesEtageresExistent(ByVal dc As dcEntrepotDataContext, ByVal codes As List(Of String), ByVal ids As List(Of Integer)) As Boolean
+        Return dc.EtagereEntrepots.Any(Function(e) codes.Contains(e.Code) AndAlso Not ids.Contains(e.Id) AndAlso e.RangeeEntrepot.AlleeEntrepot.SecteurEntrepot.IdDepot = gIdDepot)
+    End Function
+
+    ''' <summary>
     ''' Donne aux étagères leurs nouveaux codes, sauf si l'un d'eux existe déjà sur une autre
     ''' étagère du dépôt (rien n'est alors changé).
     ''' </summary>
     Private Shared Function ChangeCodesEtageres(ByVal dc As dcEntrepotDataContext, ByVal nouveauxCodes As Dictionary(Of EtagereEntrepot, String)) As Boolean
-        Dim ids As List(Of Integer) = nouveauxCodes.Keys.Select(Function(e) e.Id).ToList
-        Dim codes As List(Of String) = nouveauxCodes.Values.ToList
-        If dc.EtagereEntrepots.Any(Function(e) codes.Contains(e.Code) AndAlso Not ids.Contains(e.Id) AndAlso e.RangeeEntrepot.AlleeEntrepot.SecteurEntrepot.IdDepot = gIdDepot) Then Return False
+        If CodesEtageresExistent(dc, nouveauxCodes.Values.ToList, nouveauxCodes.Keys.Select(Function(e) e.Id).ToList) Then Return False
         For Each kvp In nouveauxCodes
             kvp.Key.Code = kvp.Value
         Next
