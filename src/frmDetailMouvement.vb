@@ -127,6 +127,7 @@ Public Class frmDetailMouvement
             chkApplyStock.Visible = mvt.Termine
         Else
             pnlEdit.Enabled = False
+            chkApplyStock.Visible = False
         End If
 
         AutoSearch = True

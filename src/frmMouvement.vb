@@ -101,10 +101,10 @@ Public Class frmMouvement
                 listMvt.Add(fgResult(i, colDef.id), typMvt)
             End If
         Next i
-        ' A merge needs at least two movements, no Topage movement, and no mix of Entree and
-        ' sortie.
+        ' A merge needs at least two movements, no Topage movement, and movements all of one
+        ' type.
         If listMvt.Count < 2 OrElse listMvt.Values.Contains(MvtType.Topage) OrElse _
-            (listMvt.Values.Contains(MvtType.Entree) And listMvt.Values.Contains(MvtType.sortie)) Then
+            listMvt.Values.Distinct().Count() > 1 Then
             SyvozaMessage.Show("Vous devez sélectionner au moins deux bons de même type (entrée ou sortie)", "Mouvement d'entrepôt")
             Exit Sub
         End If

@@ -347,8 +347,9 @@ Public Class frmStockEntrepot
                                             Where f.idArt = CLng(fgResult(rw, colDef.IdArt)) And
                                                   f.idEtag = CInt(fgResult(rw, colDef.IdEtagere))).First
             fEnt.qtt = newQtt
+            fEnt.lastChange = Now
             dc.SubmitChanges()
-            fgResult(rw, colDef.LastChange) = Now
+            fgResult(rw, colDef.LastChange) = fEnt.lastChange
         End Using
         ' Uses the value captured in ValidateEdit, so the totals shift by the difference, not by
         ' the new quantity.

@@ -25,6 +25,7 @@ Public MustInherit Class BaseTest
         moteur.ExecuteScript(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "HostTables.sql"))
         moteur.ExecuteScript(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Entrepot.sql"))
         Syvoza.slCommun.defs.gConfigDir = Dossier
+        Syvoza.slBase.defs.gAccessRights = New Syvoza.slBase.cAccessRights()
         ' Defs garde la config lue : l'oublier fait relire (défauts) celle du nouveau dossier.
         GetType(extEntrepot.Defs).GetField("_cfgEntrepot", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Nothing)
     End Sub

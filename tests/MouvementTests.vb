@@ -182,12 +182,13 @@ Public Class MouvementTests
     End Sub
 
     <Theory>
-    <InlineData(MvtType.Entree, True, False, "terminé")>
-    <InlineData(MvtType.Entree, False, True, "groupé")>
-    <InlineData(MvtType.Topage, False, False, "même type")>
-    <InlineData(MvtType.Sortie, False, False, "même type")>
-    Public Sub FusionRefuseeTermineGroupeTopageOuMelange(type As MvtType, termine As Boolean, groupe As Boolean, motif As String)
-        Mvt("Premier", MvtType.Entree, False, {1001L, 1, 0, 2D})
+    <InlineData(MvtType.Entree, MvtType.Entree, True, False, "terminé")>
+    <InlineData(MvtType.Entree, MvtType.Entree, False, True, "groupé")>
+    <InlineData(MvtType.Entree, MvtType.Topage, False, False, "même type")>
+    <InlineData(MvtType.Entree, MvtType.Sortie, False, False, "même type")>
+    <InlineData(MvtType.Interne, MvtType.Sortie, False, False, "même type")>
+    Public Sub FusionRefuseeTermineGroupeTopageOuMelange(premier As MvtType, type As MvtType, termine As Boolean, groupe As Boolean, motif As String)
+        Mvt("Premier", premier, False, {1001L, 1, 0, 2D})
         Mvt("Second", type, termine, {1001L, 1, 0, 3D}, groupe:=groupe)
         Using f As New frmMouvement()
             Modal.Run(Function() f.ShowDialog(),
@@ -246,6 +247,13 @@ Public Class MouvementTests
         Dim lignes = String.Join(" ", {"idEtagere", "qtt"}.Select(Function(c) Sql($"SELECT group_concat({c}) FROM MouvementEntrepotItem WHERE idMouvement = @p0", id)))
         Assert.Equal("3,3,1 6,0,2", lignes.Replace(".0", ""))
         ' Terminé : A12 8, A13 0 ; puis A12 8 -> 6, A11 créée à 2, les 6 de A12 passent sur A13.
+        Assert.Equal({2D, 0D, 6D}, {Stock(1, 1001), Stock(2, 1001), Stock(3, 1001)})
+        ' Sans droit d'édition, un changement d'étagère ne change que la ligne.
+        Syvoza.slBase.defs.gAccessRights.Niveau = 1
+        Using f As New frmDetailMouvement()
+            Modal.Run(Function() f.ShowDialog(id), DoubleClic(2, colDet.codeEtag), Etagere("A12"), Sub(d) d.Close())
+        End Using
+        Assert.Equal("2,3,1", Sql("SELECT group_concat(idEtagere) FROM MouvementEntrepotItem WHERE idMouvement = @p0", id))
         Assert.Equal({2D, 0D, 6D}, {Stock(1, 1001), Stock(2, 1001), Stock(3, 1001)})
     End Sub
 

@@ -62,7 +62,8 @@ Public Class StockTests
     End Sub
 
     ' Job 8 : mise en place ; étagère vide listée, ajout (F2) avec totaux, second ajout refusé,
-    ' quantité saisie dans la grille (totaux par la différence), suppression (Suppr) d'un article à 0.
+    ' quantité saisie dans la grille (totaux par la différence, date enregistrée), suppression (Suppr)
+    ' d'un article à 0, puis Suppr sur la ligne remontée (une rangée) : rien n'est supprimé.
     <Fact>
     Public Sub MetEnPlaceLeStock()
         Agencement()
@@ -93,14 +94,18 @@ Public Class StockTests
                           etapes.Add(Lignes(x))
                           touche(x, 6, Keys.Delete)
                           etapes.Add(Lignes(x))
+                          touche(x, 6, Keys.Delete)
+                          etapes.Add(Lignes(x))
                           x.Close()
                       End Sub)
         End Using
         Assert.Equal({"T=5|A=5|R1=5|E1=5|1=5|2=0|R2=0|E2=0|B=0|R1=0|E3=0",
                       "T=12|A=12|R1=5|E1=5|1=5|2=0|R2=7|E2=7|1=7|B=0|R1=0|E3=0",
                       "T=9|A=9|R1=2|E1=2|1=2|2=0|R2=7|E2=7|1=7|B=0|R1=0|E3=0",
+                      "T=9|A=9|R1=2|E1=2|1=2|R2=7|E2=7|1=7|B=0|R1=0|E3=0",
                       "T=9|A=9|R1=2|E1=2|1=2|R2=7|E2=7|1=7|B=0|R1=0|E3=0"}, etapes)
         Assert.Equal(2L, CLng(Sql("SELECT COUNT(*) FROM RangementEntrepot")))
         Assert.Equal(9D, CDec(Sql("SELECT SUM(qtt) FROM RangementEntrepot")))
+        Assert.Equal(1L, CLng(Sql("SELECT COUNT(*) FROM RangementEntrepot WHERE idEtag = 1 AND idArt = 1 AND lastChange > @p0", New Date(2024, 1, 15))))
     End Sub
 End Class

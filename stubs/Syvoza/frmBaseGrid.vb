@@ -146,6 +146,9 @@ Namespace Syvoza.slBaseGrid
         Protected Sub DeleteRow(ByVal r As Integer)
             fgResult.Rows.Remove(r)
             ComputeTotal()
+            ' Comme un changement de ligne : les règles de la fiche valent pour la ligne qui est venue sous le curseur.
+            _lastRow = fgResult.Row
+            ChangeRowPosition()
         End Sub
 
 #End Region
