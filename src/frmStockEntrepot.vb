@@ -140,114 +140,108 @@ Public Class frmStockEntrepot
     ''' affichées.
     ''' </summary>
     Private Function FillGridConsult() As Integer
-        Using dc As New dcEntrepotDataContext(gDBConfigMgr.cxString)
-            Dim req = From rg In dc.RangementEntrepots
-                      Group Join art In dc.Articles On rg.idArt Equals art.id Into arts = Group
-                      From art In arts.DefaultIfEmpty()
-                      Where rg.EtagereEntrepot.RangeeEntrepot.AlleeEntrepot.IdSecteur = _currentSecteur
-                      Select rg, art
-            If tbAllee.Text.Length <> 0 Then req = req.Where(Function(x) x.rg.EtagereEntrepot.RangeeEntrepot.AlleeEntrepot.Code = tbAllee.Text)
-            If tbCodeFilter.Text.Length <> 0 Then req = req.Where(Function(x) x.art.code.StartsWith(tbCodeFilter.Text))
-            If tbModelFilter.Text.Length <> 0 Then req = req.Where(Function(x) x.art.modele.Contains(tbModelFilter.Text))
-            If tbFournFilter.Text.Length <> 0 Then req = req.Where(Function(x) x.art.fournisseur.Contains(tbFournFilter.Text))
-            If tbCategFilter.Text.Length <> 0 Then req = req.Where(Function(x) x.art.categorie.Contains(tbCategFilter.Text))
-            If tbSCatFilter.Text.Length <> 0 Then req = req.Where(Function(x) x.art.sous_categorie.Contains(tbSCatFilter.Text))
-            If chkStockDiffZero.Checked Then req = req.Where(Function(x) x.rg.qtt <> 0)
-            If chkStockEqualZero.Checked Then req = req.Where(Function(x) x.rg.qtt = 0)
-
-            Dim lignes = req.ToList
-            Return AfficheStock(dc, lignes.Select(Function(x) x.rg).ToList,
-                                lignes.ToDictionary(Function(x) x.rg.id, Function(x) CodeArticle(x.art)),
-                                False)
-        End Using
+        Return AfficheStock(False)
     End Function
 
     ''' <summary>
     ''' Mise en place du stock : toutes les étagères du secteur, même vides.
     ''' </summary>
     Private Function FillGridEdit() As Integer
-        Using dc As New dcEntrepotDataContext(gDBConfigMgr.cxString)
-            Dim lignes = (From rg In dc.RangementEntrepots
-                          Group Join art In dc.Articles On rg.idArt Equals art.id Into arts = Group
-                          From art In arts.DefaultIfEmpty()
-                          Where rg.EtagereEntrepot.RangeeEntrepot.AlleeEntrepot.IdSecteur = _currentSecteur
-                          Select rg, art).ToList
-            Return AfficheStock(dc, lignes.Select(Function(x) x.rg).ToList,
-                                lignes.ToDictionary(Function(x) x.rg.id, Function(x) CodeArticle(x.art)),
-                                True)
-        End Using
+        Return AfficheStock(True)
     End Function
 
     ''' <summary>
     ''' Ajoute les lignes allée / rangée / étagère / article du secteur avec le total de chaque
-    ''' niveau, et le total général sur la ligne de total. Sans afficheVides, les étagères sans
-    ''' rangement (et les rangées et allées sans étagère affichée) sont omises.
+    ''' niveau, et le total général sur la ligne de total. En mise en place, tout le stock du
+    ''' secteur est affiché, étagères vides comprises ; sinon les filtres s'appliquent, et les
+    ''' étagères sans rangement retenu (et les rangées et allées sans étagère affichée) sont omises.
     ''' </summary>
-    Private Function AfficheStock(ByVal dc As dcEntrepotDataContext, ByVal rangements As List(Of RangementEntrepot), ByVal codesArt As Dictionary(Of Integer, String), ByVal afficheVides As Boolean) As Integer
-        Dim nbLignes As Integer = 0
-        Dim allees As List(Of AlleeEntrepot) = (From a In dc.AlleeEntrepots Where a.IdSecteur = _currentSecteur Order By a.Code).ToList
-        Dim rangees As List(Of RangeeEntrepot) = (From r In dc.RangeeEntrepots Where r.AlleeEntrepot.IdSecteur = _currentSecteur Order By r.Code).ToList
-        Dim etageres As List(Of EtagereEntrepot) = (From e In dc.EtagereEntrepots Where e.RangeeEntrepot.AlleeEntrepot.IdSecteur = _currentSecteur Order By e.Code).ToList
+    Private Function AfficheStock(ByVal miseEnPlace As Boolean) As Integer
+        Using dc As New dcEntrepotDataContext(gDBConfigMgr.cxString)
+            Dim req = From rg In dc.RangementEntrepots
+                      Group Join art In dc.Articles On rg.idArt Equals art.id Into arts = Group
+                      From art In arts.DefaultIfEmpty()
+                      Where rg.EtagereEntrepot.RangeeEntrepot.AlleeEntrepot.IdSecteur = _currentSecteur
+                      Select rg, art
+            If Not miseEnPlace Then
+                If tbAllee.Text.Length <> 0 Then req = req.Where(Function(x) x.rg.EtagereEntrepot.RangeeEntrepot.AlleeEntrepot.Code = tbAllee.Text)
+                If tbCodeFilter.Text.Length <> 0 Then req = req.Where(Function(x) x.art.code.StartsWith(tbCodeFilter.Text))
+                If tbModelFilter.Text.Length <> 0 Then req = req.Where(Function(x) x.art.modele.Contains(tbModelFilter.Text))
+                If tbFournFilter.Text.Length <> 0 Then req = req.Where(Function(x) x.art.fournisseur.Contains(tbFournFilter.Text))
+                If tbCategFilter.Text.Length <> 0 Then req = req.Where(Function(x) x.art.categorie.Contains(tbCategFilter.Text))
+                If tbSCatFilter.Text.Length <> 0 Then req = req.Where(Function(x) x.art.sous_categorie.Contains(tbSCatFilter.Text))
+                If chkStockDiffZero.Checked Then req = req.Where(Function(x) x.rg.qtt <> 0)
+                If chkStockEqualZero.Checked Then req = req.Where(Function(x) x.rg.qtt = 0)
+            End If
+            Dim lignes = req.ToList
+            Dim rangements As List(Of RangementEntrepot) = lignes.Select(Function(x) x.rg).ToList
+            Dim codesArt As Dictionary(Of Integer, String) = lignes.ToDictionary(Function(x) x.rg.id, Function(x) CodeArticle(x.art))
 
-        For Each a In allees
-            Dim rangeesA = rangees.Where(Function(x) x.IdAllee = a.Id).ToList
-            Dim etageresA = etageres.Where(Function(x) rangeesA.Any(Function(r) r.Id = x.IdRangee)).ToList
-            Dim rgA = rangements.Where(Function(x) etageresA.Any(Function(e) e.Id = x.idEtag)).ToList
-            If Not afficheVides AndAlso rgA.Count = 0 Then Continue For
-            Dim rowA As Row = fgResult.Rows.Add()
-            rowA(colDef.Allee) = a.Code
-            rowA(colDef.IdAllee) = a.Id
-            rowA(colDef.Qtt) = rgA.Sum(Function(x) x.qtt)
-            StyleLigne(rowA.Index, styleAllee)
-            nbLignes += 1
+            Dim nbLignes As Integer = 0
+            Dim allees As List(Of AlleeEntrepot) = (From a In dc.AlleeEntrepots Where a.IdSecteur = _currentSecteur Order By a.Code).ToList
+            Dim rangees As List(Of RangeeEntrepot) = (From r In dc.RangeeEntrepots Where r.AlleeEntrepot.IdSecteur = _currentSecteur Order By r.Code).ToList
+            Dim etageres As List(Of EtagereEntrepot) = (From e In dc.EtagereEntrepots Where e.RangeeEntrepot.AlleeEntrepot.IdSecteur = _currentSecteur Order By e.Code).ToList
 
-            For Each r In rangeesA
-                Dim etageresR = etageresA.Where(Function(x) x.IdRangee = r.Id).ToList
-                Dim rgR = rgA.Where(Function(x) etageresR.Any(Function(e) e.Id = x.idEtag)).ToList
-                If Not afficheVides AndAlso rgR.Count = 0 Then Continue For
-                Dim rowR As Row = fgResult.Rows.Add()
-                rowR(colDef.Rangee) = r.Code
-                rowR(colDef.IdAllee) = a.Id
-                rowR(colDef.IdRangee) = r.Id
-                rowR(colDef.Qtt) = rgR.Sum(Function(x) x.qtt)
-                StyleLigne(rowR.Index, styleRangee)
+            For Each a In allees
+                Dim rangeesA = rangees.Where(Function(x) x.IdAllee = a.Id).ToList
+                Dim etageresA = etageres.Where(Function(x) rangeesA.Any(Function(r) r.Id = x.IdRangee)).ToList
+                Dim rgA = rangements.Where(Function(x) etageresA.Any(Function(e) e.Id = x.idEtag)).ToList
+                If Not miseEnPlace AndAlso rgA.Count = 0 Then Continue For
+                Dim rowA As Row = fgResult.Rows.Add()
+                rowA(colDef.Allee) = a.Code
+                rowA(colDef.IdAllee) = a.Id
+                rowA(colDef.Qtt) = rgA.Sum(Function(x) x.qtt)
+                StyleLigne(rowA.Index, styleAllee)
                 nbLignes += 1
 
-                For Each e In etageresR
-                    Dim rgE = rgR.Where(Function(x) x.idEtag = e.Id).OrderBy(Function(x) x.idArt).ToList
-                    If Not afficheVides AndAlso rgE.Count = 0 Then Continue For
-                    Dim rowE As Row = fgResult.Rows.Add()
-                    rowE(colDef.Hauteur) = cEntrepotTools.CodeHauteur(a.Code, r.Code, e.Code)
-                    rowE(colDef.Code) = e.Code
-                    rowE(colDef.EAN) = e.EAN
-                    rowE(colDef.Picking) = e.Picking
-                    rowE(colDef.IdAllee) = a.Id
-                    rowE(colDef.IdRangee) = r.Id
-                    rowE(colDef.IdEtagere) = e.Id
-                    rowE(colDef.Qtt) = rgE.Sum(Function(x) x.qtt)
-                    StyleLigne(rowE.Index, styleEtagere)
+                For Each r In rangeesA
+                    Dim etageresR = etageresA.Where(Function(x) x.IdRangee = r.Id).ToList
+                    Dim rgR = rgA.Where(Function(x) etageresR.Any(Function(e) e.Id = x.idEtag)).ToList
+                    If Not miseEnPlace AndAlso rgR.Count = 0 Then Continue For
+                    Dim rowR As Row = fgResult.Rows.Add()
+                    rowR(colDef.Rangee) = r.Code
+                    rowR(colDef.IdAllee) = a.Id
+                    rowR(colDef.IdRangee) = r.Id
+                    rowR(colDef.Qtt) = rgR.Sum(Function(x) x.qtt)
+                    StyleLigne(rowR.Index, styleRangee)
                     nbLignes += 1
 
-                    For Each rg In rgE
-                        Dim rowArt As Row = fgResult.Rows.Add()
-                        rowArt(colDef.IdAllee) = a.Id
-                        rowArt(colDef.IdRangee) = r.Id
-                        rowArt(colDef.IdEtagere) = e.Id
-                        rowArt(colDef.IdArt) = rg.idArt
-                        rowArt(colDef.EANArt) = codesArt(rg.id)
-                        rowArt(colDef.Designation) = GetDescription(rg.idArt)
-                        rowArt(colDef.Qtt) = rg.qtt
-                        rowArt(colDef.LastChange) = rg.lastChange
+                    For Each e In etageresR
+                        Dim rgE = rgR.Where(Function(x) x.idEtag = e.Id).OrderBy(Function(x) x.idArt).ToList
+                        If Not miseEnPlace AndAlso rgE.Count = 0 Then Continue For
+                        Dim rowE As Row = fgResult.Rows.Add()
+                        rowE(colDef.Hauteur) = cEntrepotTools.CodeHauteur(a.Code, r.Code, e.Code)
+                        rowE(colDef.Code) = e.Code
+                        rowE(colDef.EAN) = e.EAN
+                        rowE(colDef.Picking) = e.Picking
+                        rowE(colDef.IdAllee) = a.Id
+                        rowE(colDef.IdRangee) = r.Id
+                        rowE(colDef.IdEtagere) = e.Id
+                        rowE(colDef.Qtt) = rgE.Sum(Function(x) x.qtt)
+                        StyleLigne(rowE.Index, styleEtagere)
                         nbLignes += 1
+
+                        For Each rg In rgE
+                            Dim rowArt As Row = fgResult.Rows.Add()
+                            rowArt(colDef.IdAllee) = a.Id
+                            rowArt(colDef.IdRangee) = r.Id
+                            rowArt(colDef.IdEtagere) = e.Id
+                            rowArt(colDef.IdArt) = rg.idArt
+                            rowArt(colDef.EANArt) = codesArt(rg.id)
+                            rowArt(colDef.Designation) = GetDescription(rg.idArt)
+                            rowArt(colDef.Qtt) = rg.qtt
+                            rowArt(colDef.LastChange) = rg.lastChange
+                            nbLignes += 1
+                        Next
                     Next
                 Next
             Next
-        Next
 
-        ' Total général sur la ligne de total (ligne 1)
-        fgResult(totalRow, colDef.Qtt) = rangements.Sum(Function(x) x.qtt)
-        StyleLigne(totalRow, styleTotal)
-        Return nbLignes
+            ' Total général sur la ligne de total (ligne 1)
+            fgResult(totalRow, colDef.Qtt) = rangements.Sum(Function(x) x.qtt)
+            StyleLigne(totalRow, styleTotal)
+            Return nbLignes
+        End Using
     End Function
 
     ' Code EAN de l'article, sinon son code (vide pour un article absent de la table des articles)
