@@ -62,8 +62,9 @@ Public Class StockTests
     End Sub
 
     ' Job 8 : mise en place ; étagère vide listée, ajout (F2) avec totaux, second ajout refusé,
-    ' quantité saisie dans la grille (totaux par la différence, date enregistrée), suppression (Suppr)
-    ' d'un article à 0, puis Suppr sur la ligne remontée (une rangée) : rien n'est supprimé.
+    ' quantités saisies dans la grille et validées par Entrée, qui descend d'une ligne (totaux par la
+    ' différence, date enregistrée) : Suppr sur l'article passé de 0 à 3 ne supprime rien, sur celui
+    ' passé à 0 le supprime, puis Suppr sur la ligne remontée (article à 3) : rien n'est supprimé.
     <Fact>
     Public Sub MetEnPlaceLeStock()
         Agencement()
@@ -72,6 +73,13 @@ Public Class StockTests
         Dim touche = Sub(x As Form, ligne As Integer, k As Keys)
                          CType(Champ(x, "fgResult"), C1FlexGrid).Row = ligne
                          Appeler(x, "OnKeyDown", New KeyEventArgs(k))
+                     End Sub
+        Dim saisie = Sub(x As Form, ligne As Integer, texte As Char)
+                         Dim g = CType(Champ(x, "fgResult"), C1FlexGrid)
+                         g.Row = ligne : g.Col = 9
+                         Appeler(g, "OnKeyPress", New KeyPressEventArgs(texte))
+                         Appeler(g, "ProcessCmdKey", New Message(), Keys.Enter)
+                         etapes.Add(Lignes(x))
                      End Sub
         Using f As New extEntrepot.frmStockEntrepot() With {.InitMode = True}
             Modal.Run(Function() f.ShowDialog(),
@@ -87,25 +95,26 @@ Public Class StockTests
                       End Sub,
                       Repondre("PO-01"), Click("OK"),
                       Sub(x)
-                          Dim g = CType(Champ(x, "fgResult"), C1FlexGrid)
-                          g.StartEditing(5, 9)
-                          g.Editor.Text = "2"
-                          g.FinishEditing(False)
-                          etapes.Add(Lignes(x))
+                          saisie(x, 6, "3"c)
                           touche(x, 6, Keys.Delete)
                           etapes.Add(Lignes(x))
-                          touche(x, 6, Keys.Delete)
+                          saisie(x, 5, "0"c)
+                          touche(x, 5, Keys.Delete)
+                          etapes.Add(Lignes(x))
+                          touche(x, 5, Keys.Delete)
                           etapes.Add(Lignes(x))
                           x.Close()
                       End Sub)
         End Using
         Assert.Equal({"T=5|A=5|R1=5|E1=5|1=5|2=0|R2=0|E2=0|B=0|R1=0|E3=0",
                       "T=12|A=12|R1=5|E1=5|1=5|2=0|R2=7|E2=7|1=7|B=0|R1=0|E3=0",
-                      "T=9|A=9|R1=2|E1=2|1=2|2=0|R2=7|E2=7|1=7|B=0|R1=0|E3=0",
-                      "T=9|A=9|R1=2|E1=2|1=2|R2=7|E2=7|1=7|B=0|R1=0|E3=0",
-                      "T=9|A=9|R1=2|E1=2|1=2|R2=7|E2=7|1=7|B=0|R1=0|E3=0"}, etapes)
+                      "T=15|A=15|R1=8|E1=8|1=5|2=3|R2=7|E2=7|1=7|B=0|R1=0|E3=0",
+                      "T=15|A=15|R1=8|E1=8|1=5|2=3|R2=7|E2=7|1=7|B=0|R1=0|E3=0",
+                      "T=10|A=10|R1=3|E1=3|1=0|2=3|R2=7|E2=7|1=7|B=0|R1=0|E3=0",
+                      "T=10|A=10|R1=3|E1=3|2=3|R2=7|E2=7|1=7|B=0|R1=0|E3=0",
+                      "T=10|A=10|R1=3|E1=3|2=3|R2=7|E2=7|1=7|B=0|R1=0|E3=0"}, etapes)
         Assert.Equal(2L, CLng(Sql("SELECT COUNT(*) FROM RangementEntrepot")))
-        Assert.Equal(9D, CDec(Sql("SELECT SUM(qtt) FROM RangementEntrepot")))
-        Assert.Equal(1L, CLng(Sql("SELECT COUNT(*) FROM RangementEntrepot WHERE idEtag = 1 AND idArt = 1 AND lastChange > @p0", New Date(2024, 1, 15))))
+        Assert.Equal(10D, CDec(Sql("SELECT SUM(qtt) FROM RangementEntrepot")))
+        Assert.Equal(1L, CLng(Sql("SELECT COUNT(*) FROM RangementEntrepot WHERE idEtag = 1 AND idArt = 2 AND lastChange > @p0", New Date(2024, 1, 15))))
     End Sub
 End Class

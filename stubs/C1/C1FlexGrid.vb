@@ -930,7 +930,10 @@ Namespace C1.Win.C1FlexGrid
         Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
             If _editor IsNot Nothing Then
                 If keyData = Keys.Enter OrElse keyData = Keys.Tab Then
-                    FinishEditing(False)
+                    ' Comme la grille réelle (KeyActionEnter = MoveDown) : Entrée passe à la ligne suivante.
+                    Dim r As Integer = _editRow
+                    Dim c As Integer = _editCol
+                    If FinishEditing(False) AndAlso keyData = Keys.Enter AndAlso r + 1 < Rows.Count Then [Select](r + 1, c)
                     Return True
                 ElseIf keyData = Keys.Escape Then
                     FinishEditing(True)
@@ -1114,8 +1117,8 @@ Namespace C1.Win.C1FlexGrid
         ''' Termine l'édition en cours : sans annulation, ValidateEdit (annulable) puis la valeur
         ''' convertie au type de la colonne est rangée, et AfterEdit suit. Refusée, l'ancienne valeur reste.
         ''' </summary>
-        Public Sub FinishEditing(ByVal cancel As Boolean)
-            If _editor Is Nothing OrElse _finishing Then Return
+        Public Function FinishEditing(ByVal cancel As Boolean) As Boolean
+            If _editor Is Nothing OrElse _finishing Then Return False
             _finishing = True
             Dim r As Integer = _editRow
             Dim c As Integer = _editCol
@@ -1138,7 +1141,8 @@ Namespace C1.Win.C1FlexGrid
                 Invalidate()
             End Try
             If committed Then RaiseEvent AfterEdit(Me, New RowColEventArgs(r, c))
-        End Sub
+            Return committed
+        End Function
 
         Friend Sub CancelEditing()
             FinishEditing(True)
