@@ -348,6 +348,8 @@ Public Class frmStockEntrepot
         ' Uses the value captured in ValidateEdit, so the totals shift by the difference, not by
         ' the new quantity.
         UpdateTotalRows(rw, newQtt - oldValue)
+        ' The row stays current, so Suppr and Ajouter follow its new quantity.
+        ChangeRowPosition()
     End Sub
 
     ''' <summary>

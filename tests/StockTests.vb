@@ -78,7 +78,7 @@ Public Class StockTests
                          Dim g = CType(Champ(x, "fgResult"), C1FlexGrid)
                          g.Row = ligne : g.Col = 9
                          Appeler(g, "OnKeyPress", New KeyPressEventArgs(texte))
-                         Appeler(g, "ProcessCmdKey", New Message(), Keys.Enter)
+                         Appeler(g, "ProcessCmdKey", New Message(), Keys.Tab)
                          etapes.Add(Lignes(x))
                      End Sub
         Using f As New extEntrepot.frmStockEntrepot() With {.InitMode = True}
