@@ -42,8 +42,8 @@ Public Class cComputeMvt
             Dim qttStockEntrepot As Decimal = qttStockTotalEntrepot.Sum()
             ' This total check pools all articles, so a surplus of one can hide a shortage of
             ' another. It only filters early; IsEnough checks each article. A stock equal to the
-            ' movement total is also logged as insufficient.
-            If qttStockEntrepot <= qttMvt Then
+            ' movement total suffices.
+            If qttStockEntrepot < qttMvt Then
                 log &= String.Format("Le stock sur les étagères des différents secteurs ({0}) n'est pas suffisant pour réaliser le mouvement ({1})" & vbCrLf, qttStockEntrepot, qttMvt)
                 Return Nothing
             End If

@@ -30,7 +30,9 @@ Public Class cEntrepotStockMgr
                 dic = New Dictionary(Of Long, Decimal)
                 lstBons(idBon) = dic
             End If
-            If dic.ContainsKey(idArt) Then
+            If dic Is Nothing Then
+                ' Note queued whole: ProcessEntrepotUpdate reads all its lines, this change included.
+            ElseIf dic.ContainsKey(idArt) Then
                 ' Accumulates the net change per article. For example, 10→7 then 7→9 gives -3
                 ' + 2 = -1.
                 dic(idArt) += (newQtt - oldQtt)
@@ -74,10 +76,10 @@ Public Class cEntrepotStockMgr
             ' notes loaded here get the movement id.
             Dim idBonLst As List(Of Integer) = lstBons.Where(Function(X) X.Value Is Nothing).Select(Function(X) X.Key()).ToList()
             Dim lr As LivraisonRetour
-            If idBonLst.Count = 0 Then
-                ' Every note was queued line by line, so the description names only the first
-                ' one.
-                lr = (From f In dataContext.LivraisonRetours Where f.id = lstBons.First.Key).First
+            If idBonLst.Count < lstBons.Count Then
+                ' Notes queued line by line are described by the first of them alone; a dialog
+                ' with no note loaded whole for it takes this description.
+                lr = (From f In dataContext.LivraisonRetours Where f.id = lstBons.First(Function(X) X.Value IsNot Nothing).Key).First
                 typeBonText = String.Format("{0} N° {1}", CV.TypeBonText(CType(lr.type, Syvoza.slBase.TypeBonLivraison)), lr.numero)
             End If
             For Each idBon In idBonLst
@@ -134,7 +136,7 @@ Public Class cEntrepotStockMgr
             If DicAddArt.Count > 0 Then
                 Using frmMvtStock As New frmEntreeStock()
                     frmMvtStock.ArtList = DicAddArt
-                    If typeBonText.Length = 0 Then
+                    If LstBonsE.Count <> 0 Then
                         frmMvtStock.Description = String.Format("{0} N° {1}", CV.TypeBonText(CType(LstBonsE.First().type, Syvoza.slBase.TypeBonLivraison)), String.Join(", ", LstBonsE.Select(Function(f) f.numero)))
                     Else
                         frmMvtStock.Description = typeBonText
@@ -166,7 +168,7 @@ Public Class cEntrepotStockMgr
             If DicSubArt.Count > 0 Then
                 Using frmMvtStock As New frmSortieStock()
                     frmMvtStock.ArtList = DicSubArt
-                    If typeBonText.Length = 0 Then
+                    If LstBonsS.Count <> 0 Then
                         frmMvtStock.Description = String.Format("{0} N° {1}", CV.TypeBonText(CType(LstBonsS.First().type, Syvoza.slBase.TypeBonLivraison)), String.Join(", ", LstBonsS.Select(Function(f) f.numero)))
                     Else
                         frmMvtStock.Description = typeBonText

@@ -316,7 +316,7 @@ Public MustInherit Class frmBaseESStock
   Protected Overrides Sub ZoomGrid(gridRow As Row)
     Using etagSel As New frmSelectEtagere
       etagSel.LstEtageresArticle = gridRow(colDef.data)
-      Dim res As DialogResult = etagSel.ShowDialog(gridRow(colDef.idArt), CInt(gridRow(colDef.Qtt)), typeMvt)
+      Dim res As DialogResult = etagSel.ShowDialog(gridRow(colDef.idArt), CDec(gridRow(colDef.Qtt)), typeMvt)
       If res <> Windows.Forms.DialogResult.OK Then Return
       RowData_FillRow(gridRow)
       fgResult.AutoSizeCols()
@@ -370,7 +370,7 @@ Public MustInherit Class frmBaseESStock
   Private Sub ValidateMouvement()
     ' Test sur le solde du stock
     ' vérifier que toutes les quantités sur le stock ont été traités
-    If CInt(fgResult(totalRow, colDef.Reste)) <> 0 Then  'quantité restantes non trtr
+    If CDec(fgResult(totalRow, colDef.Reste)) <> 0 Then  'quantité restantes non trtr
       If SyvozaMessage.Show("Il reste des mouvements de stock non répartis dans l'entrepôt." & vbCrLf &
      "Confirmez-vous la validation du mouvement ?", Me.Text, SyvozaMessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
         ' btOK closes the dialog with OK by default. Clearing DialogResult keeps it open when the

@@ -180,13 +180,16 @@ Public Class frmDetailMouvement
     End Sub
 
     ''' <summary>
-    ''' Only negative values are refused, so zero is accepted. CDec throws on text that is not
-    ''' numeric.
+    ''' Text that is not numeric and negative values are refused, so zero is accepted.
     ''' </summary>
     Protected Overrides Function ValidateEdit(ByVal r As Integer, ByVal c As Integer, ByVal cbState As CheckEnum) As Boolean
         'Nouvelle quantité
         Dim n As Decimal
 
+        If Not IsNumeric(fgResult.Editor.Text) Then
+            SyvozaMessage.Show("Vous devez entrer une quantité", "Mouvement")
+            Return False
+        End If
         n = CDec(fgResult.Editor.Text)
 
         If n < 0 Then

@@ -212,12 +212,15 @@ Public Class frmReassortStock
     End Function
 
     ''' <summary>
-    ''' An empty editor is accepted. Values above the fullest shelf's quantity are refused. Negative
-    ''' values pass and are recorded as a move back to storage.
+    ''' An empty editor is accepted. Text that is not numeric and values above the fullest shelf's
+    ''' quantity are refused. Negative values pass and are recorded as a move back to storage.
     ''' </summary>
     Protected Overrides Function ValidateEdit(r As Integer, c As Integer, cbState As C1.Win.C1FlexGrid.CheckEnum) As Boolean
         If fgResult.Editor.Text.Length = 0 Then
             Return True
+        End If
+        If Not IsNumeric(fgResult.Editor.Text) Then
+            Return False
         End If
 
         If CDec(fgResult.Editor.Text) > CDec(fgResult(r, colDef.QttStockage)) Then

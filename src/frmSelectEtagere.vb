@@ -145,17 +145,15 @@ Public Class frmSelectEtagere
         ' list is left unchanged.
         If dataRows = 0 Then Return
         ' Controles
-        If _qtt < CInt(fgResult(totalRow, colDef.Qtt)) Then
-            ' Setting DialogResult to None keeps the dialog open. The total is passed through CInt
-            ' first, so a total of 10.4 compares as 10.
+        If _qtt < CDec(fgResult(totalRow, colDef.Qtt)) Then
+            ' Setting DialogResult to None keeps the dialog open.
             SyvozaMessage.Show("La quantité entrée dépasse la quantité totale", "Sélection étagères")
             Me.DialogResult = DialogResult.None
             Return
         End If
         ' Renvoi grille vers lstEtageres
-        LstEtageresArticle.Clear()
-        ' Shelves hidden by the positive-stock filter are not in the grid, so they drop out of the
-        ' rebuilt list.
+        ' Shelves hidden by the positive-stock filter are not in the grid: they stay in the list.
+        LstEtageresArticle.RemoveAll(Function(f) Not (_typeMvt <> MvtType.Entree AndAlso chkOnlyQttPos.Checked AndAlso f.qttSto <= 0))
         Dim etag As EtagereES
         Dim r As Row
         For row As Integer = firstDataRow To lastDataRow

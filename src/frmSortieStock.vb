@@ -73,11 +73,12 @@ Public Class frmSortieStock
         Dim row As C1.Win.C1FlexGrid.Row = fgResult.Rows(r)
         ' Si une quantité est déjà saisie, on annule donc on réinitialise
         If CDec(row(c + 2)) <> 0 Then
-            ' A quantity already entered is first cleared, and the row data and total updated,
-            ' before the new amount is written below.
+            ' A quantity already entered is cleared, and the row data and total updated; nothing
+            ' is written again.
             row(c + 2) = 0
             RowData_UpdateQtt(r, c)
             CalculateTotalRowQtt(row)
+            Return
         End If
         ' On effectue une première saisie
         row(c + 2) = Math.Min(CDec(row(4)), CDec(row(c + 1)))

@@ -146,11 +146,24 @@ Public Class BonsTests
         Dim vus As New List(Of String)
         Dim lire = Sub(f As Form)
                        Dim g = Grille(f)
-                       vus.Add(f.GetType().Name & " " & Cellules(g, 3, 0, 3) & " " & g.Rows.Count)
+                       vus.Add(f.GetType().Name & " " & Champ(f, "tbDescription").Text & " " & Cellules(g, 3, 0, 3) & " " & g.Rows.Count)
                        Click("Annuler")(f)
                    End Sub
         Traiter(mgr, lire, lire)
-        Assert.Equal({"frmEntreeStock 1002 5 4", "frmSortieStock 1001 1 4"}, vus)
+        ' Un bon entier (dont une ligne change ensuite) avec un autre bon ligne par ligne, qui seul
+        ' donne l'autre sens : chaque fiche a sa description.
+        Sql("INSERT INTO LivraisonRetour (numero, type, idMag, idFourn, pointe) VALUES (5002, 0, 1, 2, 1), (5003, 1, 1, 2, 1)")
+        Sql("INSERT INTO LigneLivr (idBon, idArt, quantite) VALUES (2, 1001, 10), (3, 1002, 3)")
+        mgr.PrepareEntrepotUpdateFromBL(2)
+        mgr.PrepareEntrepotUpdate(2, 1001, 1, 10, 12)
+        mgr.PrepareEntrepotUpdate(1, 1002, 1, 5, 3)
+        Traiter(mgr, lire, lire)
+        mgr.PrepareEntrepotUpdateFromBL(3)
+        mgr.PrepareEntrepotUpdate(1, 1001, 1, 9, 13)
+        Traiter(mgr, lire, lire)
+        Assert.Equal({"frmEntreeStock Bon de livraison N° 5001 1002 5 4", "frmSortieStock Bon de livraison N° 5001 1001 1 4",
+                      "frmEntreeStock Bon de livraison N° 5002 1001 10 4", "frmSortieStock Bon de livraison N° 5001 1002 2 4",
+                      "frmEntreeStock Bon de livraison N° 5001 1001 4 4", "frmSortieStock Bon de sortie N° 5003 1002 3 4"}, vus)
     End Sub
 
     <Fact>
@@ -169,6 +182,9 @@ Public Class BonsTests
                     Click("Remplir les étagères")(f)
                     ' Secteur 2 seul (le 1 n'a que 5), la moins pleine d'abord
                     Assert.Equal("B012 3 3 B011 6 5 0", Cellules(g, 3, 5, 6, 7, 9, 10, 11, 4))
+                    ' Double-clic sur une étagère déjà saisie : sa quantité est annulée
+                    DoubleClic(g, 3, 5)
+                    Assert.Equal("0 3", Cellules(g, 3, 7, 4))
                     Saisir(g, 3, 7, "0")
                     Saisir(g, 3, 11, "7")
                     Assert.Equal("5", Cellules(g, 3, 11))
@@ -220,5 +236,9 @@ Public Class BonsTests
         Dim secteurs = cComputeMvt.GetSecteurListSortie(New Dictionary(Of Long, Decimal) From {{1001, 5}, {1002, 3}}, log)
         Assert.Equal({1, 2}, secteurs)
         Assert.Contains("il manque 2", log)
+        ' Un stock égal à la quantité demandée suffit (les deux secteurs ensemble).
+        log = ""
+        Assert.Equal({1, 2}, cComputeMvt.GetSecteurListSortie(New Dictionary(Of Long, Decimal) From {{1001, 10}, {1002, 1}}, log))
+        Assert.Equal("", log)
     End Sub
 End Class

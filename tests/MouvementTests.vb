@@ -232,7 +232,7 @@ Public Class MouvementTests
         Dim apresTerminer = ""
         Using f As New frmMouvement()
             Modal.Run(Function() f.ShowDialog(), Click("Rechercher"), DoubleClic(1, frmMouvement.colDef.nom),
-                      Saisir(2, "8"), DoubleClic(2, colDet.codeEtag), Etagere("A12"),
+                      Saisir(2, "abc"), LireRefus(), Saisir(2, "8"), DoubleClic(2, colDet.codeEtag), Etagere("A12"),
                       Click("Ajouter une étagère"), Etagere("A13"), Click("Marquer comme terminé"),
                       Sub(x)
                           apresTerminer = Noms(x)
@@ -244,6 +244,7 @@ Public Class MouvementTests
                       Sub(d) d.Close(), Sub(x) x.Close())
         End Using
         Assert.Equal("", apresTerminer)
+        Assert.Equal("Vous devez entrer une quantité", refus)
         Dim lignes = String.Join(" ", {"idEtagere", "qtt"}.Select(Function(c) Sql($"SELECT group_concat({c}) FROM MouvementEntrepotItem WHERE idMouvement = @p0", id)))
         Assert.Equal("3,3,1 6,0,2", lignes.Replace(".0", ""))
         ' Terminé : A12 8, A13 0 ; puis A12 8 -> 6, A11 créée à 2, les 6 de A12 passent sur A13.

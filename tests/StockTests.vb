@@ -103,6 +103,7 @@ Public Class StockTests
                           etapes.Add(Lignes(x))
                           touche(x, 5, Keys.Delete)
                           etapes.Add(Lignes(x))
+                          saisie(x, 5, "x"c)
                           x.Close()
                       End Sub)
         End Using
@@ -111,6 +112,7 @@ Public Class StockTests
                       "T=15|A=15|R1=8|E1=8|1=5|2=3|R2=7|E2=7|1=7|B=0|R1=0|E3=0",
                       "T=15|A=15|R1=8|E1=8|1=5|2=3|R2=7|E2=7|1=7|B=0|R1=0|E3=0",
                       "T=10|A=10|R1=3|E1=3|1=0|2=3|R2=7|E2=7|1=7|B=0|R1=0|E3=0",
+                      "T=10|A=10|R1=3|E1=3|2=3|R2=7|E2=7|1=7|B=0|R1=0|E3=0",
                       "T=10|A=10|R1=3|E1=3|2=3|R2=7|E2=7|1=7|B=0|R1=0|E3=0",
                       "T=10|A=10|R1=3|E1=3|2=3|R2=7|E2=7|1=7|B=0|R1=0|E3=0"}, etapes)
         Assert.Equal(2L, CLng(Sql("SELECT COUNT(*) FROM RangementEntrepot")))
