@@ -319,8 +319,8 @@ Public Class frmStockEntrepot
     Dim oldValue As Decimal
 
     ''' <summary>
-    ''' Rejects an empty, non-numeric or negative entry. The cell still holds its previous value here, so
-    ''' oldValue is captured now for ProcessQttChange after AfterEdit.
+    ''' Rejects an empty, non-numeric or negative entry. The cell still holds its previous value
+    ''' here, so oldValue is captured now for ProcessQttChange after AfterEdit.
     ''' </summary>
     Protected Overrides Function ValidateEdit(ByVal r As Integer, ByVal c As Integer, ByVal cbState As C1.Win.C1FlexGrid.CheckEnum) As Boolean
         Dim cellText As String = fgResult.Editor.Text
