@@ -21,10 +21,10 @@ Public Class frmAccesMobile
     ''' gets no descriptor.
     ''' </summary>
     Dim myColList As New List(Of cGridColDesc) _
-        From {New cGridColDesc("Id", cGridColDesc.gridColType.integer_right, 1) _
-         , New cGridColDesc("Nom", cGridColDesc.gridColType.text), New cGridColDesc("IMEI", cGridColDesc.gridColType.text), New cGridColDesc("Status", cGridColDesc.gridColType.text) _
-         , New cGridColDesc("Date modif.", cGridColDesc.gridColType.timestamp) _
-         , New cGridColDesc("Beta", cGridColDesc.gridColType.checkbox)}
+        From {New cGridColDesc("Id", cGridColDesc.gridColType.colInt, 1) _
+         , New cGridColDesc("Nom", cGridColDesc.gridColType.colText), New cGridColDesc("IMEI", cGridColDesc.gridColType.colText), New cGridColDesc("Status", cGridColDesc.gridColType.colText) _
+         , New cGridColDesc("Date modif.", cGridColDesc.gridColType.colDateHeure) _
+         , New cGridColDesc("Beta", cGridColDesc.gridColType.colBoolean)}
 
     Sub New()
         ' Cet appel est requis par le concepteur.

@@ -27,17 +27,17 @@ Public Class frmAgencement
     End Enum
 
     Private ReadOnly myColList As New List(Of cGridColDesc) From {
-               New cGridColDesc("Allée", cGridColDesc.gridColType.gcString),
-               New cGridColDesc("Rangée", cGridColDesc.gridColType.gcString),
-               New cGridColDesc("Hauteur", cGridColDesc.gridColType.gcString),
-               New cGridColDesc("Code", cGridColDesc.gridColType.gcString),
-               New cGridColDesc("EAN", cGridColDesc.gridColType.gcString),
-               New cGridColDesc("Picking", cGridColDesc.gridColType.gcBool, 4),
-               New cGridColDesc("Face", cGridColDesc.gridColType.gcString, 1),
-               New cGridColDesc("idEt", cGridColDesc.gridColType.gcInteger, 1),
-               New cGridColDesc("idAll", cGridColDesc.gridColType.gcInteger, 1),
-               New cGridColDesc("idRang", cGridColDesc.gridColType.gcInteger, 1),
-               New cGridColDesc("temp", cGridColDesc.gridColType.gcString, 1)}
+               New cGridColDesc("Allée", cGridColDesc.gridColType.colText),
+               New cGridColDesc("Rangée", cGridColDesc.gridColType.colText),
+               New cGridColDesc("Hauteur", cGridColDesc.gridColType.colText),
+               New cGridColDesc("Code", cGridColDesc.gridColType.colText),
+               New cGridColDesc("EAN", cGridColDesc.gridColType.colText),
+               New cGridColDesc("Picking", cGridColDesc.gridColType.colBoolean, 4),
+               New cGridColDesc("Face", cGridColDesc.gridColType.colText, 1),
+               New cGridColDesc("idEt", cGridColDesc.gridColType.colInt, 1),
+               New cGridColDesc("idAll", cGridColDesc.gridColType.colInt, 1),
+               New cGridColDesc("idRang", cGridColDesc.gridColType.colInt, 1),
+               New cGridColDesc("temp", cGridColDesc.gridColType.colText, 1)}
 
     Public Sub New()
 

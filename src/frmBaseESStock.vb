@@ -32,24 +32,24 @@ Public MustInherit Class frmBaseESStock
   End Enum
 #Region "Champs privés et accesseurs de propriétés"
   Private myColList As New List(Of cGridColDesc) From {
-    New cGridColDesc("Art", colTypeDef.numString),
-    New cGridColDesc("EAN", colTypeDef.txString),
-    New cGridColDesc("Désignation", colTypeDef.txString),
-    New cGridColDesc("Qtt.", colTypeDef.smxeNumeric, 2),
-    New cGridColDesc("Reste", colTypeDef.smxeNumeric, 2),
-    New cGridColDesc("Code", colTypeDef.txString),
-    New cGridColDesc("Stock", colTypeDef.smxeNumeric),
-    New cGridColDesc("Qtt", colTypeDef.smxeNumeric, 4),
-    New cGridColDesc("idE1", colTypeDef.hidden, 1),
-    New cGridColDesc("Code", colTypeDef.txString),
-    New cGridColDesc("Stock", colTypeDef.smxeNumeric),
-    New cGridColDesc("Qtt", colTypeDef.smxeNumeric, 4),
-    New cGridColDesc("idE2", colTypeDef.hidden, 1),
-    New cGridColDesc("Code", colTypeDef.standard, 4),
-    New cGridColDesc("Stock", colTypeDef.smxeNumeric, 1),
-    New cGridColDesc("Qtt", colTypeDef.smxeNumeric, 4),
-    New cGridColDesc("idEN", colTypeDef.hidden, 1),
-    New cGridColDesc("DATA", colTypeDef.standard, 1)
+    New cGridColDesc("Art", colTypeDef.colStandard),
+    New cGridColDesc("EAN", colTypeDef.colText),
+    New cGridColDesc("Désignation", colTypeDef.colText),
+    New cGridColDesc("Qtt.", colTypeDef.colDecimal, 2),
+    New cGridColDesc("Reste", colTypeDef.colDecimal, 2),
+    New cGridColDesc("Code", colTypeDef.colText),
+    New cGridColDesc("Stock", colTypeDef.colDecimal),
+    New cGridColDesc("Qtt", colTypeDef.colDecimal, 4),
+    New cGridColDesc("idE1", colTypeDef.colHidden, 1),
+    New cGridColDesc("Code", colTypeDef.colText),
+    New cGridColDesc("Stock", colTypeDef.colDecimal),
+    New cGridColDesc("Qtt", colTypeDef.colDecimal, 4),
+    New cGridColDesc("idE2", colTypeDef.colHidden, 1),
+    New cGridColDesc("Code", colTypeDef.colStandard, 4),
+    New cGridColDesc("Stock", colTypeDef.colDecimal, 1),
+    New cGridColDesc("Qtt", colTypeDef.colDecimal, 4),
+    New cGridColDesc("idEN", colTypeDef.colHidden, 1),
+    New cGridColDesc("DATA", colTypeDef.colStandard, 1)
   }
 
   ' Gestion des couleurs et styles des étagères

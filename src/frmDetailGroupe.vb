@@ -17,12 +17,12 @@ Public Class frmDetailGroupe
 
     Dim myColList As New List(Of slCommun.cGridColDesc) From _
         {
-            New slCommun.cGridColDesc("id", slCommun.cGridColDesc.gridColType.gtString),
-            New slCommun.cGridColDesc("Nom", slCommun.cGridColDesc.gridColType.gtLongString),
-            New slCommun.cGridColDesc("Type", slCommun.cGridColDesc.gridColType.gtLongString),
-            New slCommun.cGridColDesc("Date création", slCommun.cGridColDesc.gridColType.gtDate),
-            New slCommun.cGridColDesc("Terminé", slCommun.cGridColDesc.gridColType.gtCase),
-            New slCommun.cGridColDesc("Date terminé", slCommun.cGridColDesc.gridColType.gtDate)
+            New slCommun.cGridColDesc("id", slCommun.cGridColDesc.gridColType.colText),
+            New slCommun.cGridColDesc("Nom", slCommun.cGridColDesc.gridColType.colText),
+            New slCommun.cGridColDesc("Type", slCommun.cGridColDesc.gridColType.colText),
+            New slCommun.cGridColDesc("Date création", slCommun.cGridColDesc.gridColType.colDate),
+            New slCommun.cGridColDesc("Terminé", slCommun.cGridColDesc.gridColType.colBoolean),
+            New slCommun.cGridColDesc("Date terminé", slCommun.cGridColDesc.gridColType.colDate)
             }
 
     Dim _idMvt As Integer

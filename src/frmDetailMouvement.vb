@@ -21,7 +21,7 @@ Public Class frmDetailMouvement
                                                                        New cGridColDesc("Id Art", cGridColDesc.gridColType.colDecimal), _
                                                                        New cGridColDesc("Code EAN", cGridColDesc.gridColType.colText), _
                                                                        New cGridColDesc("Description", cGridColDesc.gridColType.colText), _
-                                                                       New cGridColDesc("Quantité", cGridColDesc.gridColType.colDouble, 2), _
+                                                                       New cGridColDesc("Quantité", cGridColDesc.gridColType.colDecimal, 2), _
                                                                        New cGridColDesc("N° mvt orig.", cGridColDesc.gridColType.colHidden, 1), _
                                                                        New cGridColDesc("id", cGridColDesc.gridColType.colHidden, 1)})
     Private mvt As MouvementEntrepot

@@ -3,10 +3,10 @@ Imports Syvoza.slTools
 
 Public Class frmMouvement
     Private myColList As New List(Of cGridColDesc) From {
-        New cGridColDesc(" ", cGridColDesc.gridColType.colCheckbox, 4),
+        New cGridColDesc(" ", cGridColDesc.gridColType.colBoolean, 4),
         New cGridColDesc("N°", cGridColDesc.gridColType.colLong),
-        New cGridColDesc("Nom", cGridColDesc.gridColType.colString),
-        New cGridColDesc("Type", cGridColDesc.gridColType.colString),
+        New cGridColDesc("Nom", cGridColDesc.gridColType.colText),
+        New cGridColDesc("Type", cGridColDesc.gridColType.colText),
         New cGridColDesc("Date création", cGridColDesc.gridColType.colDateHeure),
          New cGridColDesc("Terminé", cGridColDesc.gridColType.colBoolean),
         New cGridColDesc("Date terminé", cGridColDesc.gridColType.colDateHeure),

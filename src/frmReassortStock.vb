@@ -28,19 +28,19 @@ Public Class frmReassortStock
         lastCol
     End Enum
 
-    Dim myColList As New List(Of cGridColDesc) From {New cGridColDesc("Art", cGridColDesc.gridColType.Article),
-            New cGridColDesc("EAN", cGridColDesc.gridColType.texte),
-            New cGridColDesc("Désignation", cGridColDesc.gridColType.texte),
-            New cGridColDesc("Code", cGridColDesc.gridColType.texte),
-            New cGridColDesc("Qtt.", cGridColDesc.gridColType.numeric2D),
-            New cGridColDesc("idEP", cGridColDesc.gridColType.numeriqueEntier, 1),
-            New cGridColDesc("Stock Tot.", cGridColDesc.gridColType.numeric2D),
-            New cGridColDesc("Multi.", cGridColDesc.gridColType.boolean),
-            New cGridColDesc("Code", cGridColDesc.gridColType.texte),
-            New cGridColDesc("Qtt.", cGridColDesc.gridColType.numeric2D),
-            New cGridColDesc("idSto", cGridColDesc.gridColType.numeriqueEntier, 1),
-            New cGridColDesc("Mouvement", cGridColDesc.gridColType.numeriqueEntier, 6),
-            New cGridColDesc("DATA", cGridColDesc.gridColType.standard, 1)}
+    Dim myColList As New List(Of cGridColDesc) From {New cGridColDesc("Art", cGridColDesc.gridColType.colLong),
+            New cGridColDesc("EAN", cGridColDesc.gridColType.colText),
+            New cGridColDesc("Désignation", cGridColDesc.gridColType.colText),
+            New cGridColDesc("Code", cGridColDesc.gridColType.colText),
+            New cGridColDesc("Qtt.", cGridColDesc.gridColType.colDecimal2D),
+            New cGridColDesc("idEP", cGridColDesc.gridColType.colInt, 1),
+            New cGridColDesc("Stock Tot.", cGridColDesc.gridColType.colDecimal2D),
+            New cGridColDesc("Multi.", cGridColDesc.gridColType.colBoolean),
+            New cGridColDesc("Code", cGridColDesc.gridColType.colText),
+            New cGridColDesc("Qtt.", cGridColDesc.gridColType.colDecimal2D),
+            New cGridColDesc("idSto", cGridColDesc.gridColType.colInt, 1),
+            New cGridColDesc("Mouvement", cGridColDesc.gridColType.colInt, 6),
+            New cGridColDesc("DATA", cGridColDesc.gridColType.colStandard, 1)}
 
 
     Public Sub New()

@@ -11,11 +11,11 @@ Public Class frmSelectEtagere
     ''' colDef value as the column index.
     ''' </summary>
     Private myColList As New List(Of cGridColDesc) From {
-        New cGridColDesc("Code", cGridColDesc.gridColType.ColText),
-        New cGridColDesc("Stock", cGridColDesc.gridColType.ColFloat),
-        New cGridColDesc("Qtt", cGridColDesc.gridColType.ColFloat, 6),
-        New cGridColDesc("Picking", cGridColDesc.gridColType.ColBoolean, 1),
-        New cGridColDesc("idEtag", cGridColDesc.gridColType.ColInt, 1)
+        New cGridColDesc("Code", cGridColDesc.gridColType.colText),
+        New cGridColDesc("Stock", cGridColDesc.gridColType.colDecimal),
+        New cGridColDesc("Qtt", cGridColDesc.gridColType.colDecimal, 6),
+        New cGridColDesc("Picking", cGridColDesc.gridColType.colBoolean, 1),
+        New cGridColDesc("idEtag", cGridColDesc.gridColType.colInt, 1)
     }
 
     Public Enum colDef

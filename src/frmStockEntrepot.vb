@@ -8,22 +8,22 @@ Public Class frmStockEntrepot
     Inherits frmBaseRech
     Private ReadOnly myColList As New List(Of Syvoza.slCommun.cGridColDesc) From
                 {
-                    New cGridColDesc("Allée", cGridColDesc.gridColType.Alpha),
-                    New cGridColDesc("Rangée", cGridColDesc.gridColType.Alpha),
-                    New cGridColDesc("Hauteur", cGridColDesc.gridColType.Alpha),
-                    New cGridColDesc("Code", cGridColDesc.gridColType.Alpha),
-                    New cGridColDesc("EAN", cGridColDesc.gridColType.Alpha),
-                    New cGridColDesc("Picking", cGridColDesc.gridColType.Boolean),
-                    New cGridColDesc("Code", cGridColDesc.gridColType.Code),
-                    New cGridColDesc("Code EAN", cGridColDesc.gridColType.Alpha),
-                    New cGridColDesc("Désignation", cGridColDesc.gridColType.Alpha),
-                    New cGridColDesc("Quantité", cGridColDesc.gridColType.Decimal),
-                    New cGridColDesc("Dernière modif", cGridColDesc.gridColType.DateHour),
-                    New cGridColDesc("Face", cGridColDesc.gridColType.Alpha, 1),
-                    New cGridColDesc("idEt", cGridColDesc.gridColType.Integer, 1),
-                    New cGridColDesc("idAll", cGridColDesc.gridColType.Integer, 1),
-                    New cGridColDesc("idRang", cGridColDesc.gridColType.Integer, 1),
-                    New cGridColDesc("temp", cGridColDesc.gridColType.Alpha, 1)
+                    New cGridColDesc("Allée", cGridColDesc.gridColType.colText),
+                    New cGridColDesc("Rangée", cGridColDesc.gridColType.colText),
+                    New cGridColDesc("Hauteur", cGridColDesc.gridColType.colText),
+                    New cGridColDesc("Code", cGridColDesc.gridColType.colText),
+                    New cGridColDesc("EAN", cGridColDesc.gridColType.colText),
+                    New cGridColDesc("Picking", cGridColDesc.gridColType.colBoolean),
+                    New cGridColDesc("Code", cGridColDesc.gridColType.colLong),
+                    New cGridColDesc("Code EAN", cGridColDesc.gridColType.colText),
+                    New cGridColDesc("Désignation", cGridColDesc.gridColType.colText),
+                    New cGridColDesc("Quantité", cGridColDesc.gridColType.colDecimal),
+                    New cGridColDesc("Dernière modif", cGridColDesc.gridColType.colDateHeure),
+                    New cGridColDesc("Face", cGridColDesc.gridColType.colText, 1),
+                    New cGridColDesc("idEt", cGridColDesc.gridColType.colInt, 1),
+                    New cGridColDesc("idAll", cGridColDesc.gridColType.colInt, 1),
+                    New cGridColDesc("idRang", cGridColDesc.gridColType.colInt, 1),
+                    New cGridColDesc("temp", cGridColDesc.gridColType.colText, 1)
                 }
 
     Private _currentSecteur As Integer

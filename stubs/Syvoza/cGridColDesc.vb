@@ -7,53 +7,23 @@ Namespace Syvoza.slCommun
     ''' </summary>
     Public Class cGridColDesc
 
-        ''' <summary>Types de colonnes ; plusieurs noms par type, selon les écrans.</summary>
+        ''' <summary>Types de colonnes.</summary>
         Public Enum gridColType
             ' Valeur libre (objet quelconque)
-            standard
-            hidden
+            colStandard
             colHidden
-            numString
-            ' Texte
-            text
-            texte
-            Alpha
-            txString
             colText
-            colString
-            gcString
-            gtString
-            gtLongString
-            ' Entier
-            [Integer]
             colInt
-            gcInteger
-            integer_right
-            numeriqueEntier
             ' Entier long (identifiants d'article)
             colLong
-            Code
-            Article
-            ' Décimal
-            [Decimal]
             colDecimal
-            colDouble
-            colFloat
-            numeric2D
-            smxeNumeric
+            ' Décimal affiché avec deux décimales
+            colDecimal2D
             ' Booléen, affiché en case à cocher
-            [Boolean]
             colBoolean
-            gcBool
-            gtCase
-            checkbox
-            colCheckbox
-            ' Date et heure
-            DateHour
             colDateHeure
-            timestamp
             ' Date seule
-            gtDate
+            colDate
         End Enum
 
         Public Sub New(ByVal caption As String, ByVal colType As gridColType, Optional ByVal flags As Integer = 0)

@@ -207,7 +207,7 @@ Namespace Syvoza.slBaseGrid
                 For i As Integer = 0 To ColList.Count - 1
                     Dim d As cGridColDesc = ColList(i)
                     With .Cols(i)
-                        .Visible = d.Visible AndAlso (d.Flags And 1) = 0 AndAlso d.ColType <> colType.hidden AndAlso d.ColType <> colType.colHidden
+                        .Visible = d.Visible AndAlso (d.Flags And 1) = 0 AndAlso d.ColType <> colType.colHidden
                         .DataType = ColDataType(d.ColType)
                         .Format = ColFormat(d.ColType)
                     End With
@@ -225,18 +225,17 @@ Namespace Syvoza.slBaseGrid
 
         Private Shared Function ColDataType(ByVal t As colType) As Type
             Select Case t
-                Case colType.text, colType.texte, colType.Alpha, colType.txString, colType.colText, colType.colString,
-                     colType.gcString, colType.gtString, colType.gtLongString
+                Case colType.colText
                     Return GetType(String)
-                Case colType.Integer, colType.colInt, colType.gcInteger, colType.integer_right, colType.numeriqueEntier
+                Case colType.colInt
                     Return GetType(Integer)
-                Case colType.colLong, colType.Code, colType.Article
+                Case colType.colLong
                     Return GetType(Long)
-                Case colType.Decimal, colType.colDecimal, colType.colDouble, colType.colFloat, colType.numeric2D, colType.smxeNumeric
+                Case colType.colDecimal, colType.colDecimal2D
                     Return GetType(Decimal)
-                Case colType.Boolean, colType.colBoolean, colType.gcBool, colType.gtCase, colType.checkbox, colType.colCheckbox
+                Case colType.colBoolean
                     Return GetType(Boolean)
-                Case colType.DateHour, colType.colDateHeure, colType.timestamp, colType.gtDate
+                Case colType.colDateHeure, colType.colDate
                     Return GetType(Date)
                 Case Else
                     Return Nothing
@@ -245,9 +244,9 @@ Namespace Syvoza.slBaseGrid
 
         Private Shared Function ColFormat(ByVal t As colType) As String
             Select Case t
-                Case colType.numeric2D : Return "0.00"
-                Case colType.gtDate : Return "d"
-                Case colType.DateHour, colType.colDateHeure, colType.timestamp : Return "g"
+                Case colType.colDecimal2D : Return "0.00"
+                Case colType.colDate : Return "d"
+                Case colType.colDateHeure : Return "g"
                 Case Else : Return Nothing
             End Select
         End Function
