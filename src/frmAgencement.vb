@@ -54,7 +54,7 @@ Public Class frmAgencement
         hasTotalRow = False
         fgResult.Tree.Style = TreeStyleFlags.Simple
         ' The tree is drawn in the Rangee column.
-        fgResult.Tree.Column = 1
+        fgResult.Tree.Column = ColDef.Rangee
 
         ' Ajoutez une initialisation quelconque après l'appel InitializeComponent().
 

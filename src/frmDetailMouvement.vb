@@ -209,7 +209,7 @@ Public Class frmDetailMouvement
     ''' <summary>
     ''' Stores the edited quantity and, when ApplyStock is set, moves the difference into shelf
     ''' stock. oldValue comes from ValidateEdit, which runs before the new value is committed.
-    ''' Example: type 1, old 5, new 8 gives stockPart -1, so the shelf loses 3 and the storage
+    ''' Example: an exit, old 5, new 8 gives stockPart -1, so the shelf loses 3 and the storage
     ''' shelf, if any, gains 3.
     ''' </summary>
     Private Sub ProcessGridChange(ByVal r As Integer, ByVal c As Integer)
@@ -225,7 +225,7 @@ Public Class frmDetailMouvement
                     Dim idArt As Long = CLng(fgResult(r, colDef.idArt))
                     Dim idEtag As Integer = CInt(fgResult(r, colDef.idEtagere))
                     Dim idSto As Integer = CInt(fgResult(r, colDef.idStockage))
-                    Dim stockPart As Integer = CInt(IIf(.TypeMouvement = 1, -1, 1))
+                    Dim stockPart As Integer = CInt(IIf(.TypeMouvement = MvtType.Sortie, -1, 1))
 
                     ' La ligne de stock est créée si l'article n'est pas encore sur l'étagère.
                     cEntrepotTools.AjouteStock(dc, idEtag, idArt, stockPart * (newQtt - oldValue))
@@ -276,7 +276,7 @@ Public Class frmDetailMouvement
                 If c = colDef.codeSto Then item.idStockage = idEtag Else item.idEtagere = idEtag
 
                 If ApplyStock Then
-                    Dim c1 As Integer = CInt(IIf(mvt.TypeMouvement = 1, -1, 1))
+                    Dim c1 As Integer = CInt(IIf(mvt.TypeMouvement = MvtType.Sortie, -1, 1))
                     Dim s As RangementEntrepot
 
                     If c = colDef.codeSto Then c1 = -c1
@@ -332,9 +332,9 @@ Public Class frmDetailMouvement
         'IdArt
         idArt = CLng(fgResult(fgResult.Row, colDef.idArt))
 
-        ' For type 2 the first shelf entered is stored as idStockage and the second as idEtagere.
+        ' For an internal movement the first shelf entered is stored as idStockage and the second as idEtagere.
         ' Cancelling either dialog adds nothing.
-        If mvt.TypeMouvement = 2 Then
+        If mvt.TypeMouvement = MvtType.Interne Then
             'idEtagere de destination si mouvement de réassort
             Using e As New frmEnterEtagere
                 e.Desc = "Etagère d'origine"
@@ -368,7 +368,7 @@ Public Class frmDetailMouvement
                     .qtt = 0, _
                     .idMouvement = Me.mvt.Id}
 
-            ' Stays unset for other types, since idEtagDest is only filled for type 2.
+            ' Stays unset for other types, since idEtagDest is only filled for an internal movement.
             If idEtagDest <> 0 Then item.idStockage = idEtagDest
 
             dc.MouvementEntrepotItems.InsertOnSubmit(item)

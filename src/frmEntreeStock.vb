@@ -22,7 +22,7 @@ Public Class frmEntreeStock : Inherits frmBaseESStock
 
         MyBase.PrepareGrid()
         ' Must follow MyBase.PrepareGrid, which may rewrite the header row.
-        rg = fgResult.GetCellRange(0, 13, 0, 16)
+        rg = fgResult.GetCellRange(0, colDef.CodeNouvelle, 0, colDef.idEtagNouvelle)
         rg.Data = "Nouvelle étagère"
 
         'personnalisation du combo des étagères
@@ -30,7 +30,7 @@ Public Class frmEntreeStock : Inherits frmBaseESStock
         cbEtageres.ValueMember = "id"
         cbEtageres.DataSource = cEntrepotTools.ListeEtageres()
         'in-place affichage du combo des étagères
-        fgResult.Cols(13).Editor = cbEtageres
+        fgResult.Cols(colDef.CodeNouvelle).Editor = cbEtageres
     End Sub
 
 #Region "init-Stockage"
@@ -52,15 +52,15 @@ Public Class frmEntreeStock : Inherits frmBaseESStock
 
     Protected Overrides Sub DoubleClickGrid(ByVal r As Integer, ByVal c As Integer)
 
-        ' Double-clicking a filled shelf column (5 or 9) resets the row: column 3's quantity goes
-        ' back into the column two to the right, and column 4 drops to 0.
-        If fgResult(r, c) IsNot Nothing AndAlso (c = 5 OrElse c = 9) Then 'on essaie de ressaisir une quantité
+        ' Double-clicking a filled shelf code (Code1 or Code2) resets the row: the Qtt column's
+        ' quantity goes back into the column two to the right, and Reste drops to 0.
+        If fgResult(r, c) IsNot Nothing AndAlso (c = colDef.Code1 OrElse c = colDef.Code2) Then 'on essaie de ressaisir une quantité
             ' Clearing must come first, or the old quantities would stay in the row data.
             ClearRowQtt(r)
             RowData_Clear(r)
-            fgResult(r, c + 2) = fgResult(r, 3)
+            fgResult(r, c + 2) = fgResult(r, colDef.Qtt)
             RowData_UpdateQtt(r, c)
-            fgResult(r, 4) = 0
+            fgResult(r, colDef.Reste) = 0
             ComputeTotal()
         Else
             MyBase.DoubleClickGrid(r, c)
@@ -75,18 +75,18 @@ Public Class frmEntreeStock : Inherits frmBaseESStock
 
     Protected Overrides Function ValidateEdit(ByVal r As Integer, ByVal c As Integer, ByVal cbState As C1.Win.C1FlexGrid.CheckEnum) As Boolean
 
-        If c = 13 Then
+        If c = colDef.CodeNouvelle Then
 
             Dim nouvEtag As String = fgResult.Editor.Text
 
             lblError.Text = ""
             ' Both checks only set a warning and the edit is still accepted; when both match, the
             ' second message replaces the first.
-            If CStr(fgResult(r, 5)) = nouvEtag OrElse CStr(fgResult(r, 9)) = nouvEtag Then
+            If CStr(fgResult(r, colDef.Code1)) = nouvEtag OrElse CStr(fgResult(r, colDef.Code2)) = nouvEtag Then
                 lblError.Text = "Ce code est déjà dans l'une des deux colonnes de la grille"
             End If
             ' Compares by shelf id, not code, and skips selected shelves whose qttBon is 0.
-            If (CType(fgResult(r, 17), List(Of EtagereES)).Any(Function(f) f.idEtag = CInt(cbEtageres.SelectedValue) And Not f.qttBon = 0)) Then
+            If (CType(fgResult(r, colDef.data), List(Of EtagereES)).Any(Function(f) f.idEtag = CInt(cbEtageres.SelectedValue) And Not f.qttBon = 0)) Then
                 lblError.Text = "Ce code est déjà dans la liste des étagères sélectionnées"
             End If
 

@@ -55,7 +55,7 @@ Public Class frmReassortStock
         ' Row 0 holds the merged band headers set in PrepareGrid, and row 1 holds the column
         ' captions.
         Me.fixedRows = 2
-        Me.frozenCols = 3
+        Me.frozenCols = colDef.CodePicking
         Me.btClose.Visible = False
         Me.btPrint.Visible = False
         Me.AutoSearch = True
@@ -153,7 +153,7 @@ Public Class frmReassortStock
         End Using
 
         ' The two fixed header rows are not counted.
-        Return fgResult.Rows.Count - 2
+        Return fgResult.Rows.Count - fixedRows
     End Function
 
     Protected Overrides Sub DoubleClickGrid(r As Integer, c As Integer)

@@ -175,7 +175,7 @@ Public Class frmSelectEtagere
     Protected Overrides Function ValidateEdit(ByVal r As Integer,
                                               ByVal c As Integer,
                                               ByVal cbState As CheckEnum) As Boolean
-        If _typeMvt = 0 Then Return True
+        If _typeMvt = MvtType.Entree Then Return True
         Dim s As String = fgResult.Editor.Text
         If Not IsNumeric(s) Then
             Beep()

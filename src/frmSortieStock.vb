@@ -25,12 +25,12 @@ Public Class frmSortieStock
     ''' </summary>
     ''' <remarks></remarks>
     Protected Overrides Sub PrepareGrid()
-        ' The base call must come first, since columns 13 and 15 are hidden by index.
+        ' The base call must come first, since it builds the columns hidden here.
         MyBase.PrepareGrid()
-        ' Masquer la colonne de numérado de ligne du stock
-        fgResult.Cols(13).Visible = False
-        ' Masquer la colonne de couleur de fond
-        fgResult.Cols(15).Visible = False
+        ' Masquer la colonne du code de la nouvelle étagère
+        fgResult.Cols(colDef.CodeNouvelle).Visible = False
+        ' Masquer la colonne de quantité de la nouvelle étagère
+        fgResult.Cols(colDef.QttNouvelle).Visible = False
     End Sub
 
     ''' <summary>
@@ -63,9 +63,9 @@ Public Class frmSortieStock
     ''' <param name="c">Numéro de colonne</param>
     ''' <remarks></remarks>
     Protected Overrides Sub DoubleClickGrid(ByVal r As Integer, ByVal c As Integer)
-        ' Only a filled cell in column 5 or 9 is handled here; any other double-click goes to the
+        ' Only a filled cell in Code1 or Code2 is handled here; any other double-click goes to the
         ' base handling.
-        If fgResult(r, c) Is Nothing OrElse Not (c = 5 OrElse c = 9) Then
+        If fgResult(r, c) Is Nothing OrElse Not (c = colDef.Code1 OrElse c = colDef.Code2) Then
             MyBase.DoubleClickGrid(r, c)
             Return
         End If
@@ -81,10 +81,10 @@ Public Class frmSortieStock
             Return
         End If
         ' On effectue une première saisie
-        row(c + 2) = Math.Min(CDec(row(4)), CDec(row(c + 1)))
-        ' The amount written to column c+2 is the smaller of column 4 and the shelf value in c+1.
-        ' For example, 10 and 6 give 6. For c = 5 this means columns 6 and 7, and for c = 9
-        ' columns 10 and 11.
+        row(c + 2) = Math.Min(CDec(row(colDef.Reste)), CDec(row(c + 1)))
+        ' The amount written to column c+2 is the smaller of Reste and the shelf value in c+1.
+        ' For example, 10 and 6 give 6. For Code1 this means Stock1 and Qtt1, and for Code2
+        ' Stock2 and Qtt2.
         RowData_UpdateQtt(r, c)
         CalculateTotalRowQtt(row)
     End Sub

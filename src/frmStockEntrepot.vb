@@ -81,7 +81,7 @@ Public Class frmStockEntrepot
         fgAllowSorting = AllowSortingEnum.None
         hasTotalRow = True
         fgResult.Tree.Style = TreeStyleFlags.Simple
-        fgResult.Tree.Column = 1
+        fgResult.Tree.Column = colDef.Rangee
 
     End Sub
 
@@ -353,7 +353,7 @@ Public Class frmStockEntrepot
     End Sub
 
     ''' <summary>
-    ''' Adds diff to the shelf, row and aisle totals above r, then to row 1, the grand total row.
+    ''' Adds diff to the shelf, row and aisle totals above r, then to the grand total row.
     ''' Example: a quantity going from 5 to 8 gives diff 3, and each of the four totals rises by 3.
     ''' </summary>
     Private Sub UpdateTotalRows(ByVal r As Integer, ByVal diff As Decimal)
@@ -365,7 +365,7 @@ Public Class frmStockEntrepot
         fgResult(rowEtagere, colDef.Qtt) = CDec(fgResult(rowEtagere, colDef.Qtt)) + diff
         fgResult(rowRangee, colDef.Qtt) = CDec(fgResult(rowRangee, colDef.Qtt)) + diff
         fgResult(rowAllee, colDef.Qtt) = CDec(fgResult(rowAllee, colDef.Qtt)) + diff
-        fgResult(1, colDef.Qtt) = CDec(fgResult(1, colDef.Qtt)) + diff
+        fgResult(totalRow, colDef.Qtt) = CDec(fgResult(totalRow, colDef.Qtt)) + diff
 
     End Sub
 
