@@ -43,7 +43,6 @@ Public Class frmAccesMobile
 
     Protected Overrides Function FillGrid() As Integer
         Dim row As C1.Win.C1FlexGrid.Row
-        Dim c As Integer
         Using dtExt = New extEntrepot.dcEntrepotDataContext(gDBConfigMgr.cxString)
             For Each myMobile In dtExt.AccesMobile
                 row = fgResult.Rows.Add
@@ -56,9 +55,8 @@ Public Class frmAccesMobile
             Next
             ' The returned count comes from a second query on AccesMobile, not from the rows
             ' added.
-            c = dtExt.AccesMobile.Count
+            Return dtExt.AccesMobile.Count
         End Using
-        Return c
     End Function
 
     Protected Overrides Sub ZoomGrid(gridRow As C1.Win.C1FlexGrid.Row)

@@ -223,7 +223,7 @@ Public Class frmAgencement
         Using frm As New frmSecteur()
             ' On Cancel the sector list is left as it is. Otherwise it is reloaded after the
             ' dialog is disposed.
-            If frm.ShowDialog(CInt(_currentSecteur)) = DialogResult.Cancel Then Return
+            If frm.ShowDialog(_currentSecteur) = DialogResult.Cancel Then Return
         End Using
         RefreshSecteur()
     End Sub

@@ -39,8 +39,7 @@ Public Class frmSortieStock
     ''' <returns>La liste de secteurs</returns>
     ''' <remarks></remarks>
     Protected Overrides Function GetListSecteurs() As List(Of Integer)
-        Dim res As List(Of Integer) = cComputeMvt.GetSecteurListSortie(ArtList, log)
-        Return res
+        Return cComputeMvt.GetSecteurListSortie(ArtList, log)
     End Function
 
     ''' <summary>
@@ -52,8 +51,7 @@ Public Class frmSortieStock
     ''' <returns>La liste d'emplacements contenant ces articles</returns>
     ''' <remarks></remarks>
     Protected Overrides Function GetListEtageres(ByVal sectList As List(Of Integer), ByVal idArt As Long, ByVal qtt As Decimal, ByRef log As String) As List(Of EtagereES)
-        Dim res As List(Of EtagereES) = cComputeMvt.GetEtagListSortie(sectList, idArt, qtt, log)
-        Return res
+        Return cComputeMvt.GetEtagListSortie(sectList, idArt, qtt, log)
     End Function
 
     ''' <summary>

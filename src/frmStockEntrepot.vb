@@ -102,7 +102,7 @@ Public Class frmStockEntrepot
         If InitMode Then
             ' The quantity column becomes editable only in setup mode, and this is set before the
             ' base grid setup runs.
-            ColList(CInt(colDef.Qtt)).AllowEdit = True
+            ColList(colDef.Qtt).AllowEdit = True
         End If
         MyBase.PrepareGrid()
         ' Set up the style we'll use to highlight totals.
@@ -260,7 +260,7 @@ Public Class frmStockEntrepot
     Private Function GetDescription(ByVal idArt As Long) As String
         ' Each article's description is fetched only once for the life of the form.
         If Not _descriptionDict.ContainsKey(idArt) Then
-            _descriptionDict(idArt) = cArtInfo.GetArtInfo(CStr(idArt))
+            _descriptionDict(idArt) = cArtInfo.GetArtInfo(idArt)
         End If
         Return _descriptionDict(idArt)
     End Function
@@ -297,7 +297,7 @@ Public Class frmStockEntrepot
             newRow(colDef.IdEtagere) = idEtag
             newRow(colDef.IdArt) = idArt
             newRow(colDef.EANArt) = codeArt
-            newRow(colDef.Designation) = cArtInfo.GetArtInfo(CStr(idArt))
+            newRow(colDef.Designation) = cArtInfo.GetArtInfo(idArt)
             newRow(colDef.Qtt) = qtt
             newRow(colDef.LastChange) = Now
             UpdateTotalRows(newRow.Index, qtt)
@@ -332,22 +332,21 @@ Public Class frmStockEntrepot
     End Function
 
     Private Sub ProcessQttChange(r As Integer, c As Integer)
-        Dim rw As Integer = r
-        Dim newQtt As Decimal = CDec(fgResult(rw, c))
+        Dim newQtt As Decimal = CDec(fgResult(r, c))
         ' An unchanged value writes nothing and leaves LastChange and the totals as they are.
         If oldValue = newQtt Then Return
         Using dc As New dcEntrepotDataContext(gDBConfigMgr.cxString)
             Dim fEnt As RangementEntrepot = (From f In dc.RangementEntrepots
-                                            Where f.idArt = CLng(fgResult(rw, colDef.IdArt)) And
-                                                  f.idEtag = CInt(fgResult(rw, colDef.IdEtagere))).First
+                                            Where f.idArt = CLng(fgResult(r, colDef.IdArt)) And
+                                                  f.idEtag = CInt(fgResult(r, colDef.IdEtagere))).First
             fEnt.qtt = newQtt
             fEnt.lastChange = Now
             dc.SubmitChanges()
-            fgResult(rw, colDef.LastChange) = fEnt.lastChange
+            fgResult(r, colDef.LastChange) = fEnt.lastChange
         End Using
         ' Uses the value captured in ValidateEdit, so the totals shift by the difference, not by
         ' the new quantity.
-        UpdateTotalRows(rw, newQtt - oldValue)
+        UpdateTotalRows(r, newQtt - oldValue)
         ' The row stays current, so Suppr and Ajouter follow its new quantity.
         ChangeRowPosition()
     End Sub
