@@ -14,10 +14,10 @@ Public Class cComputeMvt
         ' for one sector, no stock or too little stock.
         If Not cfgEntrepot.Sortie_PrioriteSecteur Then Return Nothing
 
-        Using m_dcEntrepot As New dcEntrepotDataContext(gDBConfigMgr.cxString)
+        Using dc As New dcEntrepotDataContext(gDBConfigMgr.cxString)
 
 
-            Dim secteurList As List(Of SecteurEntrepot) = (From x In m_dcEntrepot.SecteurEntrepot Where x.IdDepot = gIdDepot Order By x.Code).ToList
+            Dim secteurList As List(Of SecteurEntrepot) = (From x In dc.SecteurEntrepot Where x.IdDepot = gIdDepot Order By x.Code).ToList
 
             Dim qttManquante As Decimal = 0
 
@@ -28,9 +28,9 @@ Public Class cComputeMvt
             'recherche le stock total present dans l'entrepot
             Dim qttStockTotalEntrepot As IQueryable(Of Decimal)
             If cfgEntrepot.Sortie_OnlyPicking Then
-                qttStockTotalEntrepot = From rg In m_dcEntrepot.RangementEntrepots Where artList.Keys.Contains(rg.idArt) And rg.EtagereEntrepot.Picking = True And rg.EtagereEntrepot.RangeeEntrepot.AlleeEntrepot.SecteurEntrepot.IdDepot = gIdDepot Select rg.qtt
+                qttStockTotalEntrepot = From rg In dc.RangementEntrepots Where artList.Keys.Contains(rg.idArt) And rg.EtagereEntrepot.Picking = True And rg.EtagereEntrepot.RangeeEntrepot.AlleeEntrepot.SecteurEntrepot.IdDepot = gIdDepot Select rg.qtt
             Else
-                qttStockTotalEntrepot = From rg In m_dcEntrepot.RangementEntrepots Where artList.Keys.Contains(rg.idArt) And rg.EtagereEntrepot.RangeeEntrepot.AlleeEntrepot.SecteurEntrepot.IdDepot = gIdDepot Select rg.qtt
+                qttStockTotalEntrepot = From rg In dc.RangementEntrepots Where artList.Keys.Contains(rg.idArt) And rg.EtagereEntrepot.RangeeEntrepot.AlleeEntrepot.SecteurEntrepot.IdDepot = gIdDepot Select rg.qtt
             End If
 
 
@@ -87,16 +87,16 @@ Public Class cComputeMvt
     End Function
     Private Shared Function IsEnough(ByVal sectList As List(Of Integer), ByVal artList As Dictionary(Of Long, Decimal), ByRef qttManquante As Decimal) As Boolean
 
-        Using m_dcEntrepot As New dcEntrepotDataContext(gDBConfigMgr.cxString)
+        Using dc As New dcEntrepotDataContext(gDBConfigMgr.cxString)
 
             qttManquante = 0
 
             Dim stockArt As Dictionary(Of Long, Decimal)
 
             If cfgEntrepot.Sortie_OnlyPicking Then
-                stockArt = (From rg In m_dcEntrepot.RangementEntrepots Where artList.Keys.Contains(rg.idArt) And rg.EtagereEntrepot.Picking = True And sectList.Contains(rg.EtagereEntrepot.RangeeEntrepot.AlleeEntrepot.IdSecteur) Group By rg.idArt Into qtt = Sum(rg.qtt)).ToDictionary(Function(x) x.idArt, Function(y) y.qtt)
+                stockArt = (From rg In dc.RangementEntrepots Where artList.Keys.Contains(rg.idArt) And rg.EtagereEntrepot.Picking = True And sectList.Contains(rg.EtagereEntrepot.RangeeEntrepot.AlleeEntrepot.IdSecteur) Group By rg.idArt Into qtt = Sum(rg.qtt)).ToDictionary(Function(x) x.idArt, Function(y) y.qtt)
             Else
-                stockArt = (From rg In m_dcEntrepot.RangementEntrepots Where artList.Keys.Contains(rg.idArt) And sectList.Contains(rg.EtagereEntrepot.RangeeEntrepot.AlleeEntrepot.IdSecteur) Group By rg.idArt Into qtt = Sum(rg.qtt)).ToDictionary(Function(x) x.idArt, Function(y) y.qtt)
+                stockArt = (From rg In dc.RangementEntrepots Where artList.Keys.Contains(rg.idArt) And sectList.Contains(rg.EtagereEntrepot.RangeeEntrepot.AlleeEntrepot.IdSecteur) Group By rg.idArt Into qtt = Sum(rg.qtt)).ToDictionary(Function(x) x.idArt, Function(y) y.qtt)
             End If
 
             For Each kvp In artList
@@ -120,8 +120,8 @@ Public Class cComputeMvt
 
         Dim le As New List(Of EtagereES)
 
-        Using m_dcEntrepot As New dcEntrepotDataContext(gDBConfigMgr.cxString)
-            Dim lst As List(Of EtagereES) = (From rg In m_dcEntrepot.RangementEntrepots Join e In m_dcEntrepot.EtagereEntrepots On rg.idEtag Equals e.Id Where rg.idArt = idArticle And e.RangeeEntrepot.AlleeEntrepot.SecteurEntrepot.IdDepot = gIdDepot Order By rg.qtt Select New EtagereES(e.Id, e.Code, e.Picking, rg.qtt)).ToList
+        Using dc As New dcEntrepotDataContext(gDBConfigMgr.cxString)
+            Dim lst As List(Of EtagereES) = (From rg In dc.RangementEntrepots Join e In dc.EtagereEntrepots On rg.idEtag Equals e.Id Where rg.idArt = idArticle And e.RangeeEntrepot.AlleeEntrepot.SecteurEntrepot.IdDepot = gIdDepot Order By rg.qtt Select New EtagereES(e.Id, e.Code, e.Picking, rg.qtt)).ToList
             ' If the article is on no shelf of the depot, the list stays empty and nothing is
             ' logged.
             If lst.Count <> 0 Then
@@ -144,9 +144,9 @@ Public Class cComputeMvt
 
         Dim le As List(Of EtagereES)
 
-        Using m_dcEntrepot As New dcEntrepotDataContext(gDBConfigMgr.cxString)
+        Using dc As New dcEntrepotDataContext(gDBConfigMgr.cxString)
             'étagères du dépôt contenant l'article
-            Dim req = From rg In m_dcEntrepot.RangementEntrepots Where rg.idArt = idArticle And rg.qtt > 0 And rg.EtagereEntrepot.RangeeEntrepot.AlleeEntrepot.SecteurEntrepot.IdDepot = gIdDepot
+            Dim req = From rg In dc.RangementEntrepots Where rg.idArt = idArticle And rg.qtt > 0 And rg.EtagereEntrepot.RangeeEntrepot.AlleeEntrepot.SecteurEntrepot.IdDepot = gIdDepot
             If sectList IsNot Nothing Then req = req.Where(Function(rg) sectList.Contains(rg.EtagereEntrepot.RangeeEntrepot.AlleeEntrepot.IdSecteur))
             If cfgEntrepot.Sortie_OnlyPicking Then req = req.Where(Function(rg) rg.EtagereEntrepot.Picking = True)
 

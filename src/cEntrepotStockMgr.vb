@@ -84,14 +84,14 @@ Public Class cEntrepotStockMgr
             End If
             For Each idBon In idBonLst
                 lr = (From f In dataContext.LivraisonRetours Where f.id = idBon).First
-                Dim isEReqMode As Boolean
+                Dim isSortie As Boolean
                 If lr.idMag = Syvoza.slCommun.defs.gIdDepot Then
-                    isEReqMode = SortieStockMode(CType(lr.type, Syvoza.slBase.TypeBonLivraison))
+                    isSortie = SortieStockMode(CType(lr.type, Syvoza.slBase.TypeBonLivraison))
                 Else
                     ' A note from another store counts only as a pointed kRetourCI whose
                     ' supplier is the depot, and it is then an entry.
                     If lr.idFourn = Syvoza.slCommun.defs.gIdDepot AndAlso lr.type = TypeBonLivraison.kRetourCI AndAlso lr.pointe.Value <> 0 Then
-                        isEReqMode = False
+                        isSortie = False
                     Else
                         ' Dropped so it adds nothing to either total. Removing here is allowed
                         ' because the loop walks the separate idBonLst.
@@ -101,7 +101,7 @@ Public Class cEntrepotStockMgr
                 End If
                 ' Exit notes have their quantities negated, so they land in the exit totals
                 ' below. For example, 5 on a kReappro note becomes -5, an exit of 5.
-                Dim coeff As Integer = CInt(IIf(isEReqMode, -1I, 1I))
+                Dim coeff As Integer = CInt(IIf(isSortie, -1I, 1I))
                 If cColisMgr.HasColis(idBon, False) Then
                     If Defs.cfgEntrepot.RangementColisFermes Then
                         ' With closed parcels stored whole, the keys are idColis rather than
@@ -113,7 +113,7 @@ Public Class cEntrepotStockMgr
                 Else
                     lstBons(idBon) = lr.LigneLivrs.ToDictionary(Function(item) item.idArt, Function(item) item.quantite * coeff)
                 End If
-                If isEReqMode Then
+                If isSortie Then
                     LstBonsS.Add(lr)
                 Else
                     LstBonsE.Add(lr)

@@ -43,8 +43,8 @@ Public Class frmAccesMobile
 
     Protected Overrides Function FillGrid() As Integer
         Dim row As C1.Win.C1FlexGrid.Row
-        Using dtExt = New extEntrepot.dcEntrepotDataContext(gDBConfigMgr.cxString)
-            For Each myMobile In dtExt.AccesMobile
+        Using dc = New extEntrepot.dcEntrepotDataContext(gDBConfigMgr.cxString)
+            For Each myMobile In dc.AccesMobile
                 row = fgResult.Rows.Add
                 row(colDef.id) = myMobile.Id
                 row(colDef.nom) = myMobile.NomDevice
@@ -55,7 +55,7 @@ Public Class frmAccesMobile
             Next
             ' The returned count comes from a second query on AccesMobile, not from the rows
             ' added.
-            Return dtExt.AccesMobile.Count
+            Return dc.AccesMobile.Count
         End Using
     End Function
 

@@ -6,8 +6,8 @@ Imports colTypeDef = Syvoza.slCommun.cGridColDesc.gridColType
 
 Public MustInherit Class frmBaseESStock
   ''' <summary>
-  ''' Values are grid column indexes and must follow the order of myColList. Bidon fills the Stock
-  ''' slot of the new shelf block, so that block keeps the same offsets as the others.
+  ''' Values are grid column indexes and must follow the order of myColList. StockNouvelle is the
+  ''' hidden Stock slot of the new shelf block, so that block keeps the same offsets as the others.
   ''' </summary>
   Public Enum colDef As Integer
     idArt = 0
@@ -24,7 +24,7 @@ Public MustInherit Class frmBaseESStock
     Qtt2
     idEtag2
     CodeNouvelle
-    Bidon
+    StockNouvelle
     QttNouvelle
     idEtagNouvelle
     data
@@ -169,18 +169,18 @@ Public MustInherit Class frmBaseESStock
     Dim qtt As Decimal
     Dim Ean As String = ""
     For Each pair As KeyValuePair(Of Long, Decimal) In ArtList
-      Dim r2 As Row = fgResult.Rows.Add()
+      Dim r As Row = fgResult.Rows.Add()
       idArt = pair.Key
-      r2.Item(colDef.idArt) = idArt
+      r.Item(colDef.idArt) = idArt
       qtt = pair.Value
-      r2.Item(colDef.Qtt) = qtt
+      r.Item(colDef.Qtt) = qtt
       ' Reste starts equal to the requested quantity and is lowered by CalculateTotalRowQtt.
-      r2.Item(colDef.Reste) = qtt ' Peut être modifié à l'ouverture du dialogue s'il y a déjà des mouvements saisis pour cette commande / BL
+      r.Item(colDef.Reste) = qtt ' Peut être modifié à l'ouverture du dialogue s'il y a déjà des mouvements saisis pour cette commande / BL
       ' Renseignement et stockage dans la ligne de la grille de EAN et dénomination article
-      r2.Item(colDef.Designation) = cArtInfo.GetArtInfo(idArt, idArt, Ean)
-      r2.Item(colDef.EANArt) = Ean
+      r.Item(colDef.Designation) = cArtInfo.GetArtInfo(idArt, idArt, Ean)
+      r.Item(colDef.EANArt) = Ean
       '        Création des références de stockage dans l'entrepôt
-      r2.Item(colDef.data) = New List(Of EtagereES)
+      r.Item(colDef.data) = New List(Of EtagereES)
     Next
     Return ArtList.Count
   End Function

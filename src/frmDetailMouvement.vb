@@ -276,22 +276,22 @@ Public Class frmDetailMouvement
                 If c = colDef.codeSto Then item.idStockage = idEtag Else item.idEtagere = idEtag
 
                 If ApplyStock Then
-                    Dim c1 As Integer = CInt(IIf(mvt.TypeMouvement = MvtType.Sortie, -1, 1))
+                    Dim stockPart As Integer = CInt(IIf(mvt.TypeMouvement = MvtType.Sortie, -1, 1))
                     Dim s As RangementEntrepot
 
-                    If c = colDef.codeSto Then c1 = -c1
+                    If c = colDef.codeSto Then stockPart = -stockPart
 
                     If c = colDef.codeEtag Then
                         s = dc.RangementEntrepots.First(Function(f) f.idEtag = idEtagOrig And f.idArt = idArt)
 
                         'L'étagère d'origine rend ce que le mouvement lui a donné (entrée) ou reprend ce qu'il lui a pris (sortie)
-                        s.qtt -= c1 * qtt
+                        s.qtt -= stockPart * qtt
 
                     Else
                         s = dc.RangementEntrepots.First(Function(f) f.idEtag = idStockage And f.idArt = idArt)
 
                         'L'étagère de stockage d'origine reprend ce que le mouvement lui a pris
-                        s.qtt -= c1 * qtt
+                        s.qtt -= stockPart * qtt
 
                     End If
 
@@ -303,11 +303,11 @@ Public Class frmDetailMouvement
                             New RangementEntrepot With { _
                                 .idEtag = idEtag, _
                                 .idArt = idArt, _
-                                .qtt = c1 * qtt, _
+                                .qtt = stockPart * qtt, _
                                 .lastChange = Now})
 
                     Else
-                        r1.qtt += c1 * qtt
+                        r1.qtt += stockPart * qtt
 
                     End If
                 End If

@@ -105,22 +105,22 @@ Public Class frmReassortStock
                 q = q.Where(Function(e) e.qtt <= CInt(Me.tbMinQtt.Text))
             End If
 
-            Dim aq = From rg In dc.RangementEntrepots Join e In dc.EtagereEntrepots On rg.idEtag Equals e.Id
+            Dim stockages = From rg In dc.RangementEntrepots Join e In dc.EtagereEntrepots On rg.idEtag Equals e.Id
                     Where e.Picking = False AndAlso rg.qtt <> 0 AndAlso e.RangeeEntrepot.AlleeEntrepot.SecteurEntrepot.IdDepot = gIdDepot
                     Select New With {.idArt = rg.idArt, .idEtag = rg.idEtag, .qtt = rg.qtt, .Code = e.Code}
             ' Storage stock is loaded once, and each picking row is matched to it in memory.
-            Dim items = aq.ToList
+            Dim items = stockages.ToList
 
             ' Picking shelves of articles with no stocked storage shelf are skipped. The grid
             ' therefore never has a row without a source shelf.
             For Each row In q
-                Dim iiq = From s In items Where s.idArt = row.idArt
-                ' The list is sorted by quantity, highest first, so iiqq(0) is the fullest storage
+                Dim stockagesArt = From s In items Where s.idArt = row.idArt
+                ' The list is sorted by quantity, highest first, so stockagesTries(0) is the fullest storage
                 ' shelf. That shelf fills the "Etagère max stock" band and is the one that direct
                 ' Qtt edits apply to.
-                Dim iiqq = From f In iiq Order By f.qtt Descending
+                Dim stockagesTries = From f In stockagesArt Order By f.qtt Descending
 
-                If iiqq.Count = 0 Then
+                If stockagesTries.Count = 0 Then
                     Continue For
                 End If
 
@@ -134,18 +134,18 @@ Public Class frmReassortStock
                 cRow(colDef.QttPicking) = row.qtt
                 ' This total covers only storage shelves with non-zero stock, not the picking
                 ' shelf.
-                cRow(colDef.TotalStock) = Aggregate s In iiqq Into Sum(s.qtt)
+                cRow(colDef.TotalStock) = Aggregate s In stockagesTries Into Sum(s.qtt)
 
-                cRow(colDef.CodeStockage) = iiqq(0).Code
-                cRow(colDef.idStockage) = iiqq(0).idEtag
-                cRow(colDef.QttStockage) = iiqq(0).qtt
+                cRow(colDef.CodeStockage) = stockagesTries(0).Code
+                cRow(colDef.idStockage) = stockagesTries(0).idEtag
+                cRow(colDef.QttStockage) = stockagesTries(0).qtt
                 ' The shelf list is stored only when several storage shelves exist. A Nothing data
                 ' cell therefore means a single shelf, which ValidateMouvement and AllowStartEdit
                 ' rely on.
-                If iiqq.Count > 1 Then
+                If stockagesTries.Count > 1 Then
 
                     cRow(colDef.MultiStock) = True
-                    cRow(colDef.data) = (From f In iiqq Select New EtagereES(f.idEtag, f.Code, False, f.qtt)).ToList()
+                    cRow(colDef.data) = (From f In stockagesTries Select New EtagereES(f.idEtag, f.Code, False, f.qtt)).ToList()
                 End If
 
 
@@ -233,7 +233,7 @@ Public Class frmReassortStock
 
     ''' <summary>
     ''' This copies the grid quantity onto the fullest shelf's list entry, so the list stays in step
-    ''' with the Qtt column. That entry is always present because idStockage comes from iiqq(0).
+    ''' with the Qtt column. That entry is always present because idStockage comes from stockagesTries(0).
     ''' </summary>
     Private Sub ProcessEndEdit(r As Integer, c As Integer)
 
