@@ -4,7 +4,7 @@ Imports C1.Win.C1FlexGrid
 Public Class AccesMobileTests
     Inherits BaseTest
 
-    ' Job 20 : la liste montre l'appareil et son statut ; le zoom ouvre frmMobile, OK enregistre et la liste se recharge.
+    ' La liste montre l'appareil et son statut ; le zoom ouvre frmMobile, OK enregistre et la liste se recharge.
     <Fact>
     Public Sub ListeLesAppareilsEtChangeLeurStatut()
         Sql("INSERT INTO AccesMobile (NomDevice, IMEI, Status, DateOperation, isBeta) VALUES (@p0, @p1, @p2, @p3, @p4)",

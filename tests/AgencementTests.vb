@@ -4,7 +4,7 @@ Imports extEntrepot
 Imports Col = extEntrepot.frmAgencement.ColDef
 
 ''' <summary>
-''' Agencement (frmAgencement, jobs 1 à 6) puis règles de renommage et de suppression. Chaque test
+''' Agencement (frmAgencement) puis règles de renommage et de suppression. Chaque test
 ''' part de l'allée A (id 1), sa rangée 01 (id 1), ses étagères A011 (id 1, picking, EAN) et A012 (id 2).
 ''' </summary>
 Public Class AgencementTests

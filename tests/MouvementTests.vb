@@ -1,4 +1,4 @@
-' Mouvements d'entrepôt (jobs 9 à 14) : liste, fin, fusion, détail, modifications, impression ;
+' Mouvements d'entrepôt : liste, fin, fusion, détail, modifications, impression ;
 ' puis les règles : sens du stock à la fin d'un mouvement, fusion avec et sans cumul des lignes.
 Imports System.IO
 Imports Xunit

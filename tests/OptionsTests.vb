@@ -10,7 +10,7 @@ Public Class OptionsTests
         Return CType(Champ(f, nom), CheckBox)
     End Function
 
-    ' Job 17 : les options de remplissage des entrées et des sorties, OK, sont écrites dans le fichier de config.
+    ' Les options de remplissage des entrées et des sorties, OK, sont écrites dans le fichier de config.
     <Fact>
     Public Sub OptionsDeRemplissageEnregistrees()
         Using f As New frmOptEntrees()
@@ -38,7 +38,7 @@ Public Class OptionsTests
         Assert.True(cfg.Sortie_PrioriteSecteur)
     End Sub
 
-    ' Job 19 : nom du dépôt, options changées ; la question des colis fermés refusée laisse le dialogue
+    ' Nom du dépôt, options changées ; la question des colis fermés refusée laisse le dialogue
     ' ouvert sans rien écrire, acceptée tout est écrit ; un nouveau chargement de Defs relit les options.
     <Fact>
     Public Sub OptionsDuModuleEnregistreesEtRelues()

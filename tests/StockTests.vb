@@ -27,7 +27,7 @@ Public Class StockTests
         Return s
     End Function
 
-    ' Job 7 : totaux par étagère, rangée, allée, total général, et chacun des filtres.
+    ' Consultation : totaux par étagère, rangée, allée, total général, et chacun des filtres.
     <Fact>
     Public Sub ConsulteLeStockAvecTotauxEtFiltres()
         Agencement()
@@ -61,7 +61,7 @@ Public Class StockTests
         Assert.Equal(attendu, vu)
     End Sub
 
-    ' Job 8 : mise en place ; étagère vide listée, ajout (F2) avec totaux, second ajout refusé,
+    ' Mise en place ; étagère vide listée, ajout (F2) avec totaux, second ajout refusé,
     ' quantités saisies dans la grille et validées par Entrée, qui descend d'une ligne (totaux par la
     ' différence, date enregistrée) : Suppr sur l'article passé de 0 à 3 ne supprime rien, sur celui
     ' passé à 0 le supprime, puis Suppr sur la ligne remontée (article à 3) : rien n'est supprimé.
