@@ -115,9 +115,9 @@ Public Class frmReassortStock
             ' therefore never has a row without a source shelf.
             For Each row In q
                 Dim stockagesArt = From s In items Where s.idArt = row.idArt
-                ' The list is sorted by quantity, highest first, so stockagesTries(0) is the fullest storage
-                ' shelf. That shelf fills the "Etagère max stock" band and is the one that direct
-                ' Qtt edits apply to.
+                ' The list is sorted by quantity, highest first, so stockagesTries(0) is the fullest
+                ' storage shelf. That shelf fills the "Etagère max stock" band and is the one that
+                ' direct Qtt edits apply to.
                 Dim stockagesTries = From f In stockagesArt Order By f.qtt Descending
 
                 If stockagesTries.Count = 0 Then
