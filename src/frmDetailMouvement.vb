@@ -332,7 +332,8 @@ Public Class frmDetailMouvement
         'IdArt
         idArt = CLng(fgResult(fgResult.Row, colDef.idArt))
 
-        ' For an internal movement the first shelf entered is stored as idStockage and the second as idEtagere.
+        ' For an internal movement the first shelf entered is stored as idStockage and the second
+        ' as idEtagere.
         ' Cancelling either dialog adds nothing.
         If mvt.TypeMouvement = MvtType.Interne Then
             'idEtagere de destination si mouvement de réassort

@@ -233,7 +233,8 @@ Public Class frmReassortStock
 
     ''' <summary>
     ''' This copies the grid quantity onto the fullest shelf's list entry, so the list stays in step
-    ''' with the Qtt column. That entry is always present because idStockage comes from stockagesTries(0).
+    ''' with the Qtt column. That entry is always present because idStockage comes from
+    ''' stockagesTries(0).
     ''' </summary>
     Private Sub ProcessEndEdit(r As Integer, c As Integer)
 
